@@ -1126,9 +1126,9 @@ END
                     tmpsMessage = tmpsMessage & "Adresse: " & oAktivitaet.AdrNrGes & vbNewLine
                     tmpsMessage = tmpsMessage & oAktivitaet.Name & ", " & oAktivitaet.Strasse & ", " & oAktivitaet.PLZ & " " & oAktivitaet.Ort & vbNewLine
                     For Each locKontakt As Kontakt In oAktivitaet.Kontakte
-                        If Not String.IsNullOrEmpty(locKontakt.eAdresse) Then
+                        If Not String.IsNullOrEmpty(locKontakt.Kontakt) Then
                             tmpsMessage = tmpsMessage & "  Kontakt:     " & locKontakt.KontaktName & vbCrLf
-                            tmpsMessage = tmpsMessage & "       Verbindung:  " & locKontakt.eAdresse & vbCrLf
+                            tmpsMessage = tmpsMessage & "       Verbindung:  " & locKontakt.Kontakt & vbCrLf
                             If Not String.IsNullOrEmpty(locKontakt.Bemerkung) Then tmpsMessage = tmpsMessage & "       Bemerkung:    " & locKontakt.Bemerkung & vbCrLf
                             tmpsMessage = tmpsMessage & "       KontaktArt: " & locKontakt.KontaktArt & vbCrLf
                         End If
