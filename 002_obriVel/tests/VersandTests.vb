@@ -4,13 +4,7 @@ Imports ALVEDOR.Common.fenlaVioServerDienst.fenlaVioServiceBasis
 ''' <summary>SMS and mail through the stand-ins that stubs/start.sh starts.</summary>
 <TestFixture>
 Public Class VersandTests
-    Private Const SmsDatei As String = "/tmp/obrivel-sms.txt"
     Private Const MailOrdner As String = "/tmp/obrivel-mail/new"
-
-    Private Shared Function MailSettings(ByVal port As Integer) As cls_Settings
-        Return New cls_Settings With {.EmailSMTPServer = "127.0.0.1", .Port = port, .VerbindungsTyp = 0, .EmailAnmeldung = False,
-                                      .EmailAdresse = "dienst@example.org", .EmailAbsender = "obriVel", .TimerPeriod = 5}
-    End Function
 
     Private Shared Function Mail(ByVal betreff As String) As String
         If Not Directory.Exists(MailOrdner) Then Return Nothing
@@ -18,7 +12,7 @@ Public Class VersandTests
     End Function
 
     Private Shared Function LetzteSms() As String
-        Return If(File.Exists(SmsDatei), File.ReadAllLines(SmsDatei).LastOrDefault(), Nothing)
+        Return SmsZeilen().LastOrDefault()
     End Function
 
     <SetUp>
@@ -29,16 +23,18 @@ Public Class VersandTests
     <Test>
     Public Sub MailVersand_KommtAnOderGibtFalseUndProtokolliert()
         Dim betreff As String = "Test " & Guid.NewGuid().ToString("N")
-        Assert.IsTrue(clsSrvMail.MailVersand("kunde@example.org", betreff, "Hallo Welt", MailSettings(2525)))
+        Assert.IsTrue(clsSrvMail.MailVersand("kunde@example.org", betreff, "Hallo Welt", MailSettings()))
         StringAssert.Contains("Hallo Welt", Mail(betreff))
 
-        Assert.IsFalse(clsSrvMail.MailVersand("kunde@example.org", "geschlossen", "x", MailSettings(1)))
+        Dim geschlossen As cls_Settings = MailSettings()
+        geschlossen.Port = 1
+        Assert.IsFalse(clsSrvMail.MailVersand("kunde@example.org", "geschlossen", "x", geschlossen))
         StringAssert.Contains("Problem beim Versand einer eMail.", File.ReadAllText(clsEventLogger.LogFile))
     End Sub
 
     <Test>
     Public Sub Tester_SmsMitRichtigemUndFalschemAccount()
-        Using f As New frmTester(MailSettings(2525))
+        Using f As New frmTester(MailSettings())
             f.Show()
             f.TabControl1.SelectedTab = f.tab_SMS
             f.tb_SMSText.Text = "Test " & Guid.NewGuid().ToString("N")
@@ -62,7 +58,7 @@ Public Class VersandTests
     <Test>
     Public Sub TestMails_VonTesterUndKonfiguratorKommenAn()
         Dim betreff As String = "Tester " & Guid.NewGuid().ToString("N")
-        Using f As New frmTester(MailSettings(2525))
+        Using f As New frmTester(MailSettings())
             f.Show()
             f.TabControl1.SelectedTab = f.tab_Email
             f.tb_MailEmpfänger.Text = "kunde@example.org"
@@ -74,7 +70,7 @@ Public Class VersandTests
         StringAssert.Contains("aus dem Tester", Mail(betreff))
 
         Dim vorher As Integer = Directory.GetFiles(MailOrdner).Length
-        cls_SettingsManager.SaveSettings(MailSettings(2525))
+        cls_SettingsManager.SaveSettings(MailSettings())
         Using f As New frmKonfigurator()
             f.Show()
             f.TabControl1.SelectedTab = f.Tab_Email
