@@ -78,6 +78,13 @@ Friend Class clsLohnartSrv
   End Function
 
   ''' <summary>
+  ''' The wage types, filtered as in Lohnarten, as the items of a list control.
+  ''' </summary>
+  Friend Function ToArrayList(ByVal bUnproduktiv As Boolean, ByVal bInaktiv As Boolean) As Object()
+    Return Lohnarten(bUnproduktiv, bInaktiv)
+  End Function
+
+  ''' <summary>
   ''' Linear search. It throws ArgumentException when the number is missing and never returns
   ''' Nothing.
   ''' </summary>

@@ -32,7 +32,7 @@ Friend Class ucFilterFuerStrukturierteDaten
 #End Region
 
     Public Event bnFilterValid(ByVal Valid As Boolean) Implements IFenlaVioFilterControl.bnFilterValid
-    Public Sub bnFilterAuslesen()
+    Public Sub bnFilterAuslesen() Implements IFenlaVioFilterControl.bnFilterAuslesen
         _Werte.Clear()
         _WerteLookUp.Clear()
         ' Row 0 is the "all" row, and DBNull there means a partial selection. With all rows

@@ -38,7 +38,7 @@ Friend Class ucFilterFuerZahl
         WerteAnzeigen()
     End Sub
 
-    Private Sub WerteAnzeigen()
+    Private Sub WerteAnzeigen() Implements IFenlaVioFilterControl.WerteAnzeigen
         lblFeld.Text = _SpaltenBezeichnung
         ' _Werte holds either no entries or exactly four: operator 1, value 1, operator 2, value
         ' 2, with "" for a missing value.
