@@ -472,12 +472,12 @@ Namespace C1.Win.C1FlexGrid
 
         Public Property TopRow As Integer
             Get
-                Return _topRow
+                Return Math.Max(_topRow, Rows.Fixed)
             End Get
             Set(ByVal value As Integer)
                 value = Math.Max(Rows.Fixed, Math.Min(value, Rows.Count - 1))
-                If value = _topRow Then Return
-                Dim oldRange As New CellRange With {.r1 = _topRow}
+                If value = TopRow Then Return
+                Dim oldRange As New CellRange With {.r1 = TopRow}
                 _topRow = value
                 Invalidate()
                 RaiseEvent AfterScroll(Me, New RangeEventArgs(oldRange, New CellRange With {.r1 = value}))
@@ -487,8 +487,8 @@ Namespace C1.Win.C1FlexGrid
         ''' <summary>The last row that is at least partly shown.</summary>
         Public ReadOnly Property BottomRow As Integer
             Get
-                Dim last As Integer = _topRow
-                For r As Integer = Math.Max(_topRow, Rows.Fixed) To Rows.Count - 1
+                Dim last As Integer = TopRow
+                For r As Integer = TopRow To Rows.Count - 1
                     If RowTopDisplay(r) >= ClientSize.Height Then Exit For
                     last = r
                 Next
@@ -510,11 +510,11 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         Public Sub ShowCell(ByVal r As Integer, ByVal c As Integer)
-            If r < _topRow Then
+            If r < TopRow Then
                 TopRow = r
             Else
-                While r > BottomRow AndAlso _topRow < r
-                    TopRow = _topRow + 1
+                While r > BottomRow AndAlso TopRow < r
+                    TopRow = TopRow + 1
                 End While
             End If
         End Sub
@@ -529,10 +529,10 @@ Namespace C1.Win.C1FlexGrid
                 If i < r Then y += Rows(i).HeightDisplay
             Next
             If r < Rows.Fixed Then Return y
-            For i As Integer = _topRow To r - 1
+            For i As Integer = TopRow To r - 1
                 y += Rows(i).HeightDisplay
             Next
-            For i As Integer = r To _topRow - 1
+            For i As Integer = r To TopRow - 1
                 y -= Rows(i).HeightDisplay
             Next
             Return y
@@ -585,7 +585,7 @@ Namespace C1.Win.C1FlexGrid
             hitRow = -1
             hitCol = -1
             For r As Integer = 0 To Rows.Count - 1
-                If r >= Rows.Fixed AndAlso r < _topRow Then Continue For
+                If r >= Rows.Fixed AndAlso r < TopRow Then Continue For
                 Dim y As Integer = RowTopDisplay(r)
                 If p.Y >= y AndAlso p.Y < y + Rows(r).HeightDisplay Then hitRow = r
             Next
@@ -615,7 +615,7 @@ Namespace C1.Win.C1FlexGrid
 
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
             MyBase.OnMouseWheel(e)
-            TopRow = _topRow - Math.Sign(e.Delta) * 3
+            TopRow = TopRow - Math.Sign(e.Delta) * 3
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
@@ -623,7 +623,7 @@ Namespace C1.Win.C1FlexGrid
             If _updating > 0 Then Return
             Dim g As Graphics = e.Graphics
             For r As Integer = 0 To Rows.Count - 1
-                If (r >= Rows.Fixed AndAlso r < _topRow) OrElse Not Rows(r).Visible Then Continue For
+                If (r >= Rows.Fixed AndAlso r < TopRow) OrElse Not Rows(r).Visible Then Continue For
                 For c As Integer = 0 To Cols.Count - 1
                     If Not Cols(c).Visible Then Continue For
                     Dim rc As Rectangle = GetCellRectDisplay(r, c)

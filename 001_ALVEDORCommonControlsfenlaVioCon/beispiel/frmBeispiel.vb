@@ -1,0 +1,71 @@
+Imports C1.Win.C1FlexGrid
+
+''' <summary>
+''' Shows every public control of the library with the values its properties return. With a folder
+''' as argument (holding Personal.db, Grunddaten.db and Journale.db) the wage-type and department
+''' boxes are filled from it.
+''' </summary>
+Public Class frmBeispiel
+    Inherits Form
+
+    Private ReadOnly datum As New fenlaVioDateInput
+    Private ReadOnly zahl As New fenlaVioNumericInput
+    Private ReadOnly monat As New fenlaVioMonthPicker
+    Private ReadOnly auswahl As New fenlaVioComboBox
+    Private ReadOnly abteilung As New bnNETcboAbteilung
+    Private ReadOnly lohnart As New fenlaVioLohnArt
+    Private ReadOnly raster As New fenlaVioMasterChildGrid
+    Private ReadOnly werte As New Label With {.AutoSize = True}
+
+    Public Shared Sub Main(ByVal args() As String)
+        Application.Run(New frmBeispiel(If(args.Length > 0, args(0), "")))
+    End Sub
+
+    Public Sub New(ByVal datenOrdner As String)
+        Text = "fenlaVio-Steuerelemente"
+        ClientSize = New Size(640, 520)
+        Dim zeile As Integer = 10
+        For Each c As Control In New Control() {datum, zahl, monat, auswahl, abteilung, lohnart}
+            Controls.Add(New Label With {.Text = c.GetType().Name, .Location = New Point(10, zeile + 3), .AutoSize = True})
+            c.Location = New Point(190, zeile)
+            Controls.Add(c)
+            zeile += 32
+        Next
+        auswahl.Items.AddRange({"kurz", "ein ziemlich langer Eintrag in der Auswahlliste"})
+        raster.Cols.Count = 3
+        raster.bnChildGrid = New C1FlexGrid With {.Visible = False}
+        raster.bnChildGrid.Cols.Count = 3
+        For i As Integer = 1 To 3
+            raster.bnAddRow(0)(1) = "Auftrag " & i
+        Next
+        raster.SetBounds(10, zeile, 420, 200)
+        Controls.Add(raster)
+        werte.Location = New Point(440, zeile)
+        Controls.Add(werte)
+        AddHandler raster.bnFillChildGrid, AddressOf KindZeilenFuellen
+        AddHandler datum.TextChanged, AddressOf WerteZeigen
+        AddHandler zahl.TextChanged, AddressOf WerteZeigen
+        AddHandler monat.Changed, AddressOf WerteZeigen
+        AddHandler abteilung.SelectedIndexChanged, AddressOf WerteZeigen
+        AddHandler lohnart.Leave, AddressOf WerteZeigen
+        If datenOrdner <> "" Then
+            lohnart.Init(datenOrdner, "", False)
+            abteilung.bnFill(IO.Path.Combine(datenOrdner, "Journale.db"), "alle")
+        End If
+        WerteZeigen(Me, EventArgs.Empty)
+    End Sub
+
+    Private Sub KindZeilenFuellen(ByVal nRow As Integer)
+        raster.bnChildGrid.Rows.Count = 1
+        For i As Integer = 1 To 2
+            raster.bnChildGrid.Rows.Add()(1) = raster.Rows(nRow)(1).ToString() & ", Position " & i
+        Next
+    End Sub
+
+    Private Sub WerteZeigen(ByVal sender As Object, ByVal e As EventArgs)
+        werte.Text = "Datum: " & datum.Value.ToShortDateString() & vbLf & "Zahl: " & zahl.Value & vbLf &
+                     "Monat: " & monat.bnMonth & "/" & monat.bnYear & vbLf & "  von " & monat.bnDateBegin & vbLf & "  bis " & monat.bnDateEnd & vbLf &
+                     "Abteilung: " & abteilung.bnAbteilungsnummer & " " & abteilung.bnAbteilungsBezeichnung & vbLf &
+                     "Lohnart: " & lohnart.bnSelektierteLohnart & " " & lohnart.bnSelektierteLohnartBezeichnung
+    End Sub
+End Class
