@@ -2,8 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Helpers of the tests: the database that stubs/start.sh provides through the SQL Server stand-in,
-''' and message boxes that are closed as soon as they show.
+''' Helpers of the tests: the database that stubs/start.sh provides through the SQL Server stand-in.
 ''' </summary>
 Friend Module Hilfen
     Public Const ConnectionString As String = "Data Source=127.0.0.1,14330;Initial Catalog=obrivel;uid=obrivel;pwd=obrivel;"
@@ -60,23 +59,5 @@ Friend Module Hilfen
     Public Function MailSettings() As cls_Settings
         Return New cls_Settings With {.EmailSMTPServer = "127.0.0.1", .Port = 2525, .VerbindungsTyp = 0, .EmailAnmeldung = False,
                                       .EmailAdresse = "dienst@example.org", .EmailAbsender = "obriVel", .TimerPeriod = 5}
-    End Function
-
-    ''' <summary>Runs the action and returns the captions of the message boxes it showed.</summary>
-    Public Function MessageBoxTitel(ByVal action As Action) As List(Of String)
-        Dim titel As New List(Of String)
-        Using t As New Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If f.GetType().Name = "MessageBoxForm" Then
-                                           titel.Add(f.Text)
-                                           f.Close()
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
-            action()
-        End Using
-        Return titel
     End Function
 End Module

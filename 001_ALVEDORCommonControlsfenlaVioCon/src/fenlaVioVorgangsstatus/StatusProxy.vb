@@ -3,7 +3,7 @@ Namespace fenlaVioVorgangsstatus
     ''' Builds the status trees for project, Regie and Wartung orders. Initialize must run first;
     ''' until then every list method returns an empty list.
     ''' </summary>
-    Friend Class StatusProxy
+    Public Class StatusProxy
 
         Private _initialized As Boolean
 
@@ -20,7 +20,7 @@ Namespace fenlaVioVorgangsstatus
         ''' Reads the database paths only once per instance. Later calls return at once, so this
         ''' instance never picks up paths changed afterwards.
         ''' </summary>
-        Friend Sub Initialize()
+        Public Sub Initialize()
 
             If _initialized Then Exit Sub
 
@@ -40,7 +40,7 @@ Namespace fenlaVioVorgangsstatus
         ''' the Projektstatus table are then attached as sub statuses of the top-level entry whose
         ''' Nummer equals their ProjektstatusID.
         ''' </summary>
-        Friend Function ListeFüllenProjekt() As List(Of Auftragsstatus)
+        Public Function ListeFüllenProjekt() As List(Of Auftragsstatus)
 
             Dim statusListe As New List(Of Auftragsstatus)
             If Not _initialized Then Return statusListe
@@ -189,7 +189,7 @@ Namespace fenlaVioVorgangsstatus
         ''' Same layout as the project list, with user rows taken from the Regiestatus table of the
         ''' Regie database.
         ''' </summary>
-        Friend Function ListeFüllenRegie() As List(Of Auftragsstatus)
+        Public Function ListeFüllenRegie() As List(Of Auftragsstatus)
 
             Dim statusListe As New List(Of Auftragsstatus)
             If Not _initialized Then Return statusListe
@@ -284,7 +284,7 @@ Namespace fenlaVioVorgangsstatus
         ''' A flat, fixed list. Nummer, NummerOriginal, SortIndex and StatusOriginal are equal, from
         ''' 0 to 6, and nothing is read from the database or the configuration.
         ''' </summary>
-        Friend Function ListeFüllenWartung() As List(Of Auftragsstatus)
+        Public Function ListeFüllenWartung() As List(Of Auftragsstatus)
 
             Dim statusListe As New List(Of Auftragsstatus)
             If Not _initialized Then Return statusListe
