@@ -154,7 +154,8 @@ Namespace C1.Win.C1FlexGrid
                 Return If(col < Grid.Cols.Count AndAlso Grid.Cols(col).DataType Is GetType(Boolean) AndAlso Index >= Grid.Rows.Fixed, CObj(False), Nothing)
             End Get
             Set(ByVal value As Object)
-                Values(col) = value
+                ' A bound grid keeps an empty cell as DBNull, as its DataTable would.
+                Values(col) = If(value Is Nothing AndAlso TypeOf Grid.DataSource Is DataTable, DBNull.Value, value)
                 Grid.Invalidate()
             End Set
         End Property

@@ -1,4 +1,5 @@
 Namespace fenlaVioFilter
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmFilterBaseForm
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,6 @@
 Namespace fenlaVioFilter
 
-    Friend Class frmFilterBaseForm
+    Public Class frmFilterBaseForm
 
         Private WithEvents _FilterControl As IFenlaVioFilterControl = Nothing
 

@@ -1,7 +1,7 @@
 Imports BasicsFA = ALVEDOR.Basics
 
 Namespace fenlaVioFilter
-Friend Class ucFilterFuerStrukturierteDaten
+Public Class ucFilterFuerStrukturierteDaten
     Implements IFenlaVioFilterControl
 
     ''' <summary>

@@ -1,5 +1,5 @@
 Namespace fenlaVioFilter
-Friend Class ucFilterFuerZahl
+Public Class ucFilterFuerZahl
     Implements IFenlaVioFilterControl
 
     Event bnFilterValid(ByVal IsValid As Boolean) Implements IFenlaVioFilterControl.bnFilterValid
