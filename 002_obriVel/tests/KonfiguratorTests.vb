@@ -17,10 +17,10 @@ Public Class KonfiguratorTests
     End Sub
 
     <Test>
-    Public Sub Konfigurator_SpeichertDieEingabenUndZeigtSieBeimNaechstenOeffnen()
-        cls_SettingsManager.SaveSettings(New cls_Settings With {.TimerPeriod = 5, .Port = 25, .VerbindungsTyp = 1})
+    Public Sub Konfigurator_MeldetFehlendeEinstellungenSpeichertUndZeigtSieWieder()
+        File.Delete(SettingsFile)
         Using f As New frmKonfigurator()
-            f.Show()
+            CollectionAssert.AreEqual({"Einstellungen müssen eingetragen werden"}, MessageBoxTitel(AddressOf f.Show))
             f.tb_SqlServer.Text = "127.0.0.1,14330"
             f.tb_SqlDbname.Text = "obrivel"
             f.num_Intervall.Value = 3
