@@ -926,11 +926,6 @@ END
                 Else
                     nextItem.UserID = 0
                 End If
-                If Not locReader.GetValue(22) Is DBNull.Value Then
-                    nextItem.DatumInformiertDelegiert = CDate(locReader.GetValue(22))
-                Else
-                    nextItem.DatumInformiertDelegiert = Date.MinValue
-                End If
 
                 nextItem.SQLConnectionString = SQLConnectionString
 

@@ -53,6 +53,26 @@ Public Class AktivitaetenTests
     End Sub
 
     <Test>
+    Public Sub LaufProBenutzer_MeldetEigeneUndZurInfo()
+        Dim adresse As String = "pro" & Guid.NewGuid().ToString("N") & "@example.org"
+        Leeren("ICRemindAktMA", "1;MA;2;" & adresse & ";00:00;23:59;0;0;;1;;1")
+        Aktivitaet(1, "MA", "XX", 1, 1, 30)
+        Aktivitaet(2, "XX", "MA", 2, 1, 20)
+        Sql("INSERT INTO wflowUsers (UserId, AktivitaetenId, BenutzerID, DatumWiederVorlage, OK) VALUES (7, 2, 'MA', @p0, 0)", VorMinuten(5))
+        Dim d As clsSrvAktivitaetenMeldungen = Dienst()
+
+        d.starteErinnerungslaufProBenutzerID()
+        Dim mails As List(Of String) = MailsAn(adresse)
+        Assert.AreEqual(2, mails.Count)
+        Assert.AreEqual(1, mails.Where(Function(m) m.Contains("Zur Info")).Count())
+        Assert.AreEqual("eMail: " & adresse, Erinnert(1, 0))
+        Assert.AreEqual("eMail: " & adresse, Erinnert(2, 7))
+
+        d.starteErinnerungslaufProBenutzerID()
+        Assert.AreEqual(1, MailsAn(adresse).Where(Function(m) Not m.Contains("Zur Info")).Count(), "die eigene Aktivität nicht noch einmal")
+    End Sub
+
+    <Test>
     Public Sub Regeln_SchreibenIhrenGrundStattZuSenden()
         Dim morgen As String = Date.Now.AddHours(1).ToString("HH:mm") & ";" & Date.Now.AddHours(2).ToString("HH:mm")
         If Date.Now.Hour >= 22 Then morgen = "00:00;00:01"
