@@ -420,14 +420,12 @@ Namespace C1.Win.C1FlexGrid
                 Dim table As DataTable = TryCast(value, DataTable)
                 If table Is Nothing Then Return
                 Rows.Count = Rows.Fixed
+                Rows.Count = Rows.Fixed + table.Rows.Count
                 Cols.Count = Cols.Fixed + table.Columns.Count
                 For c As Integer = 0 To table.Columns.Count - 1
                     Cols(Cols.Fixed + c).DataType = table.Columns(c).DataType
-                Next
-                For Each dr As DataRow In table.Rows
-                    Dim r As Row = Rows.Add()
-                    For c As Integer = 0 To table.Columns.Count - 1
-                        r.Values(Cols.Fixed + c) = dr(c)
+                    For r As Integer = 0 To table.Rows.Count - 1
+                        Rows(Rows.Fixed + r).Values(Cols.Fixed + c) = table.Rows(r)(c)
                     Next
                 Next
                 Invalidate()

@@ -28,7 +28,7 @@ Public Module TSqlToPostgres
             If i + 1 < parts.Length Then s = Regex.Replace(s, "(?<![\w$])N$", "", RegexOptions.IgnoreCase)
             parts(i) = s
         Next
-        Return IfExistsBlock(Convert(String.Concat(parts)))
+        Return IfExistsBlock(ConvertToCast(String.Concat(parts)))
     End Function
 
     Private Function ParameterIndex(ByVal names As List(Of String), ByVal name As String) As Integer
@@ -41,7 +41,7 @@ Public Module TSqlToPostgres
     End Function
 
     ''' <summary>CONVERT(type, expression) becomes CAST(expression AS type).</summary>
-    Private Function Convert(ByVal sql As String) As String
+    Private Function ConvertToCast(ByVal sql As String) As String
         Dim m As Match = Regex.Match(sql, "\bCONVERT\s*\(", RegexOptions.IgnoreCase)
         While m.Success
             Dim open As Integer = m.Index + m.Length - 1
