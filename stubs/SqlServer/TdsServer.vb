@@ -268,12 +268,12 @@ Public Class TdsSession
             tokens.Add(ErrorToken(50000, message, 16))
             tokens.Add(Done(doneType, 2, 0, 0))
         End Try
-        ' The last DONE of the request ends it; in an RPC the procedure's DONEPROC follows.
-        Dim last As Byte() = tokens(tokens.Count - 1)
+        ' In an RPC the procedure's return status and DONEPROC end the reply; in a batch its last DONE does.
         If isRpc Then
             tokens.Add(Token(&H79, BitConverter.GetBytes(0), False))
             tokens.Add(Done(&HFE, 0, &HE0, 0))
         Else
+            Dim last As Byte() = tokens(tokens.Count - 1)
             last(1) = CByte(last(1) And Not 1)
         End If
         SendTokens(tokens.ToArray())
