@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Windows.Forms
 
 ''' <summary>
 ''' Helpers of the tests: the database that stubs/start.sh provides through the SQL Server stand-in.
@@ -50,10 +49,15 @@ Friend Module Hilfen
         Return If(File.Exists("/tmp/obrivel-sms.txt"), File.ReadAllLines("/tmp/obrivel-sms.txt"), New String() {})
     End Function
 
+    ''' <summary>The texts of the mails that the SMTP server of stubs/start.sh received so far.</summary>
+    Public Function Mails() As List(Of String)
+        If Not Directory.Exists("/tmp/obrivel-mail/new") Then Return New List(Of String)
+        Return Directory.GetFiles("/tmp/obrivel-mail/new").Select(Function(f) File.ReadAllText(f)).ToList()
+    End Function
+
     ''' <summary>The texts of the mails received so far that were sent to the address.</summary>
     Public Function MailsAn(ByVal adresse As String) As List(Of String)
-        If Not Directory.Exists("/tmp/obrivel-mail/new") Then Return New List(Of String)
-        Return Directory.GetFiles("/tmp/obrivel-mail/new").Select(Function(f) File.ReadAllText(f)).Where(Function(t) t.Contains("To: " & adresse)).ToList()
+        Return Mails().Where(Function(t) t.Contains("To: " & adresse)).ToList()
     End Function
 
     Public Function MailSettings() As cls_Settings

@@ -4,11 +4,8 @@ Imports ALVEDOR.Common.fenlaVioServerDienst.fenlaVioServiceBasis
 ''' <summary>SMS and mail through the stand-ins that stubs/start.sh starts.</summary>
 <TestFixture>
 Public Class VersandTests
-    Private Const MailOrdner As String = "/tmp/obrivel-mail/new"
-
     Private Shared Function Mail(ByVal betreff As String) As String
-        If Not Directory.Exists(MailOrdner) Then Return Nothing
-        Return Directory.GetFiles(MailOrdner).Select(Function(f) File.ReadAllText(f)).FirstOrDefault(Function(t) t.Contains("Subject: " & betreff))
+        Return Mails().FirstOrDefault(Function(t) t.Contains("Subject: " & betreff))
     End Function
 
     Private Shared Function LetzteSms() As String
@@ -69,7 +66,7 @@ Public Class VersandTests
         End Using
         StringAssert.Contains("aus dem Tester", Mail(betreff))
 
-        Dim vorher As Integer = Directory.GetFiles(MailOrdner).Length
+        Dim vorher As Integer = Mails().Count
         cls_SettingsManager.SaveSettings(MailSettings())
         Using f As New frmKonfigurator()
             f.Show()
@@ -78,7 +75,7 @@ Public Class VersandTests
             Assert.AreEqual(1, MessageBoxTitel(AddressOf f.btnTestEmail.PerformClick).Count)
             f.Close()
         End Using
-        Assert.AreEqual(vorher + 1, Directory.GetFiles(MailOrdner).Length)
+        Assert.AreEqual(vorher + 1, Mails().Count)
         Assert.IsNotNull(Mail("Test Mail"))
     End Sub
 End Class

@@ -34,19 +34,19 @@ End Namespace
 Namespace ALVEDOR.Basics.fenlaVioBasis
 
     Public Class clsFenlaVioErrorLog
-        Private Shared LogPath As String = ""
+        Private Shared AppPath As String = ""
 
         Public Shared Sub Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean, Optional ByVal sParam As String = "")
-            LogPath = Path.Combine(If(sAppPath = "", AppDomain.CurrentDomain.BaseDirectory, sAppPath), "fenlaVioErrorLog.log")
+            AppPath = sAppPath
         End Sub
 
         Public Shared Sub ErrorLog(ByVal ex As Exception, ByVal sTitel As String, ByVal sText As String, ByVal icon As MessageBoxIcon)
-            File.AppendAllText(If(LogPath = "", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "fenlaVioErrorLog.log"), LogPath),
+            File.AppendAllText(Path.Combine(If(AppPath = "", AppDomain.CurrentDomain.BaseDirectory, AppPath), "fenlaVioErrorLog.log"),
                                Date.Now.ToString("yyyy-MM-dd HH:mm:ss") & " [" & icon.ToString() & "] " & sTitel & ": " & sText & Environment.NewLine & If(ex Is Nothing, "", ex.ToString() & Environment.NewLine))
         End Sub
 
         Public Shared Sub Dispose()
-            LogPath = ""
+            AppPath = ""
         End Sub
     End Class
 
