@@ -820,7 +820,7 @@ END
                 If Not locReader.GetValue(5) Is DBNull.Value Then nextItem.UserErfasst = locReader.GetValue(5).ToString
                 If Not locReader.GetValue(6) Is DBNull.Value Then nextItem.DatumAenderung = Date.Parse(locReader.GetValue(6).ToString)
                 If Not locReader.GetValue(7) Is DBNull.Value Then nextItem.UserAenderung = locReader.GetValue(7).ToString
-                If Not locReader.GetValue(8) Is DBNull.Value Then nextItem.DatumWiedervorlage = Date.Parse(locReader.Item(8).ToString)
+                If Not locReader.GetValue(8) Is DBNull.Value Then nextItem.DatumWiedervorlage = CDate(locReader.Item(8))
                 If Not locReader.GetValue(9) Is DBNull.Value Then nextItem.Eigentuemer = locReader.GetValue(9).ToString
                 If Not locReader.GetValue(10) Is DBNull.Value Then nextItem.ArtId = locReader.GetValue(10).ToString
                 If Not locReader.GetValue(11) Is DBNull.Value Then nextItem.AdrNrGes = locReader.GetValue(11).ToString
@@ -901,7 +901,7 @@ END
                 If Not locReader.GetValue(5) Is DBNull.Value Then nextItem.UserErfasst = locReader.GetValue(5).ToString
                 If Not locReader.GetValue(6) Is DBNull.Value Then nextItem.DatumAenderung = Date.Parse(locReader.GetValue(6).ToString)
                 If Not locReader.GetValue(7) Is DBNull.Value Then nextItem.UserAenderung = locReader.GetValue(7).ToString
-                If Not locReader.GetValue(8) Is DBNull.Value Then nextItem.DatumWiedervorlage = Date.Parse(locReader.Item(8).ToString)
+                If Not locReader.GetValue(8) Is DBNull.Value Then nextItem.DatumWiedervorlage = CDate(locReader.Item(8))
                 If Not locReader.GetValue(9) Is DBNull.Value Then
                     nextItem.Eigentuemer = locReader.GetValue(9).ToString
                     If nextItem.Eigentuemer <> myAktivitaetenMeldung.BenutzerID Then
