@@ -53,8 +53,8 @@ Public Class frmBeispiel
         werte.Location = New Point(440, zeile)
         Controls.Add(werte)
         AddHandler raster.bnFillChildGrid, AddressOf KindZeilenFuellen
-        AddHandler datum.TextChanged, AddressOf WerteZeigen
-        AddHandler zahl.TextChanged, AddressOf WerteZeigen
+        AddHandler datum.Leave, AddressOf WerteZeigen
+        AddHandler zahl.Leave, AddressOf WerteZeigen
         AddHandler monat.Changed, AddressOf WerteZeigen
         AddHandler abteilung.SelectedIndexChanged, AddressOf WerteZeigen
         AddHandler lohnart.Leave, AddressOf WerteZeigen

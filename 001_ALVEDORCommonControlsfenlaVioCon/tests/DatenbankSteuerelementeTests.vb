@@ -32,6 +32,24 @@ Public Class DatenbankSteuerelementeTests
     End Sub
 
     <Test>
+    Public Sub LohnArt_OhnePersonalDb_ProtokolliertUndBleibtLeer()
+        Dim leer As String = Path.Combine(Ordner, "ohnePersonal")
+        Directory.CreateDirectory(leer)
+        File.Delete(Path.Combine(leer, "fenlaVioErrorLog.log"))
+        Servers.clsDBSrv.DBSrv.Dispose() ' the shared server keeps the path of its first use
+        Try
+            Using l As New fenlaVioLohnArt
+                l.Init(leer, "", False)
+                Assert.AreEqual(0, l.Controls.OfType(Of ComboBox).Single().Items.Count)
+            End Using
+            StringAssert.Contains("SqliteException", File.ReadAllText(Path.Combine(leer, "fenlaVioErrorLog.log")))
+        Finally
+            Servers.clsDBSrv.DBSrv.Dispose()
+            Dim init As New clsFenlaVioInit(Ordner, "", False)
+        End Try
+    End Sub
+
+    <Test>
     Public Sub Abteilung_FuellenMitUndOhneAlleUndFalscherPfad()
         Using c As New bnNETcboAbteilung
             Assert.IsTrue(c.bnFill(Path.Combine(Ordner, "Journale.db"), "ALLE"))

@@ -108,6 +108,26 @@ Public Class EingabeTests
     End Sub
 
     <Test>
+    Public Sub MasterChildGrid_KlickAufDenBaumKlapptNurDatensaetze()
+        Using f As New Form, g As New fenlaVioMasterChildGrid
+            g.Cols.Count = 2
+            g.bnChildGrid = New C1FlexGrid
+            g.bnAddRow(0)
+            g.bnAddRow(0)
+            g.SetBounds(0, 0, 300, 300)
+            f.Controls.Add(g)
+            f.Show()
+
+            FilterTests.Klick(g, 3, 0)
+            Assert.IsTrue(g.Rows(3).Node.Expanded, "ein Datensatz klappt auf")
+            FilterTests.Klick(g, 4, 0)
+            FilterTests.Klick(g, 4, 0)
+            Assert.IsTrue(g.Rows(3).Node.Expanded, "die Detailzeile ändert nichts")
+            Assert.IsTrue(g.bnChildGrid.Visible)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub Lizenz_OhneWertKeineLizenz()
         ' Mono's registry may lack the standard key; only the key is made, never the licence value.
         Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion")

@@ -24,9 +24,9 @@ Public Class FilterTests
         Return f
     End Function
 
-    ''' <summary>A user's click on a check box of the grid.</summary>
-    Private Shared Sub Klick(ByVal grid As C1FlexGrid, ByVal row As Integer)
-        Dim rc As Drawing.Rectangle = grid.GetCellRectDisplay(row, 1)
+    ''' <summary>A user's click on a cell of the grid, by default the check box.</summary>
+    Friend Shared Sub Klick(ByVal grid As C1FlexGrid, ByVal row As Integer, Optional ByVal col As Integer = 1)
+        Dim rc As Drawing.Rectangle = grid.GetCellRectDisplay(row, col)
         grid.GetType().GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New MouseEventArgs(MouseButtons.Left, 1, rc.X + 5, rc.Y + 5, 0)})
     End Sub
 

@@ -2,7 +2,8 @@
 ' fenlaVioGrdSrv): each kind of database is a file in the program path (Grunddaten.db, Personal.db,
 ' Projekte.db, Regie.db), opened through Mono's SQLite provider; a record set reads the rows of a
 ' query and walks through them; the base data server reads GrdFelde (GrdNummer, GrdInhalt) from
-' Grunddaten.db.
+' Grunddaten.db. A database that cannot be opened or read fails with an ArithmeticException around
+' the SQLite error, as the callers catch it.
 Imports Mono.Data.Sqlite
 
 Namespace ALVEDOR.Basics.bnNETDBConnect
@@ -44,10 +45,14 @@ Namespace ALVEDOR.Basics.fenlaVioDbConn
         Public Sub New(ByVal sPfad As String, ByVal nModus As Integer)
         End Sub
 
-        ''' <summary>Throws when the file does not exist.</summary>
+        ''' <summary>Throws an ArithmeticException when the file does not exist.</summary>
         Public Sub OpenDatabase(ByVal sPfad As String, Optional ByVal nModus As Integer = 0, Optional ByVal bExklusiv As Boolean = False, Optional ByVal sBenutzer As String = "", Optional ByVal sPasswort As String = "")
             Connection = New SqliteConnection("Data Source=" & sPfad & ";FailIfMissing=True")
-            Connection.Open()
+            Try
+                Connection.Open()
+            Catch ex As SqliteException
+                Throw New ArithmeticException(ex.Message, ex)
+            End Try
         End Sub
 
         Public Sub CloseDatabase()
@@ -66,11 +71,16 @@ Namespace ALVEDOR.Basics.fenlaVioDbConn
 
         Public Property Database As clsConnDB
 
+        ''' <summary>Throws an ArithmeticException when the query fails or the database is not open.</summary>
         Public Sub SQL(ByVal sSQL As String, ByVal sName As String, Optional ByVal nTyp As Integer = 0, Optional ByVal nSperre As Integer = 0)
-            Using cmd As New SqliteCommand(sSQL, Database.Connection), reader As SqliteDataReader = cmd.ExecuteReader()
-                _rows = New DataTable
-                _rows.Load(reader)
-            End Using
+            Try
+                Using cmd As New SqliteCommand(sSQL, Database.Connection), reader As SqliteDataReader = cmd.ExecuteReader()
+                    _rows = New DataTable
+                    _rows.Load(reader)
+                End Using
+            Catch ex As Exception When TypeOf ex Is SqliteException OrElse TypeOf ex Is InvalidOperationException
+                Throw New ArithmeticException(ex.Message, ex)
+            End Try
             _position = 0
         End Sub
 

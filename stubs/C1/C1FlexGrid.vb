@@ -580,6 +580,11 @@ Namespace C1.Win.C1FlexGrid
             Invalidate()
         End Sub
 
+        ''' <summary>An outline button belongs to a node with rows of a deeper level below it.</summary>
+        Private Function HasButton(ByVal r As Integer) As Boolean
+            Return r + 1 < Rows.Count AndAlso (Not Rows(r + 1).IsNode OrElse Rows(r + 1).Node.Level > Rows(r).Node.Level)
+        End Function
+
         Private Function HitTest(ByVal p As Point, ByRef hitRow As Integer, ByRef hitCol As Integer) As Boolean
             hitRow = -1
             hitCol = -1
@@ -601,7 +606,7 @@ Namespace C1.Win.C1FlexGrid
             Dim r, c As Integer
             If Not HitTest(e.Location, r, c) Then Return
             If Rows(r).IsNode AndAlso c = Tree.Column Then
-                Rows(r).Node.Expanded = Not Rows(r).Node.Expanded
+                If HasButton(r) Then Rows(r).Node.Expanded = Not Rows(r).Node.Expanded
                 Return
             End If
             If r >= Rows.Fixed Then [Select](r, c)
@@ -632,7 +637,7 @@ Namespace C1.Win.C1FlexGrid
                     g.DrawRectangle(SystemPens.ControlDark, rc.X, rc.Y, rc.Width - 1, rc.Height - 1)
                     Dim v As Object = Rows(r)(c)
                     If Rows(r).IsNode AndAlso c = Tree.Column Then
-                        g.DrawString(If(Rows(r).Node.Expanded, "−", "+"), Font, SystemBrushes.ControlText, rc.X + 2 + Rows(r).Node.Level * 8, rc.Y + 2)
+                        If HasButton(r) Then g.DrawString(If(Rows(r).Node.Expanded, "−", "+"), Font, SystemBrushes.ControlText, rc.X + 2 + Rows(r).Node.Level * 8, rc.Y + 2)
                     ElseIf Cols(c).DataType Is GetType(Boolean) AndAlso Not isFixed Then
                         Dim state As ButtonState = If(v Is Nothing OrElse v Is DBNull.Value, ButtonState.Inactive Or ButtonState.Checked, If(CBool(v), ButtonState.Checked, ButtonState.Normal))
                         ControlPaint.DrawCheckBox(g, rc.X + 3, rc.Y + (rc.Height - 13) \ 2, 13, 13, state Or ButtonState.Flat)
