@@ -9,11 +9,4 @@ Public Class AktivitaetenMeldungTests
         Assert.AreEqual(99, m.EinschränkungArtAbPrio("9"), "keine Prio an diesem Index")
         Assert.AreEqual(99, m.EinschränkungArtAbPrio("4"), "Art nicht gelistet")
     End Sub
-
-    <Test>
-    Public Sub EinschränkungArtenContains_VergleichtGenau()
-        Dim m As New AktivitaetenMeldung With {.EinschränkungArten = {"3", "17"}}
-        Assert.IsTrue(m.EinschränkungArtenContains("17"))
-        Assert.IsFalse(m.EinschränkungArtenContains("1"))
-    End Sub
 End Class

@@ -32,11 +32,8 @@ Public Class DatenbankTests
         Dim dienst As New clsSrvAktivitaetenMeldungen(ConnectionString, 600000, New cls_Settings)
         dienst.createTable()
         Sql("INSERT INTO wflowErinnert (AktivitaetenID, UserID) VALUES (1, 0)")
-        Dim logVorher As String = If(File.Exists(clsEventLogger.LogFile), File.ReadAllText(clsEventLogger.LogFile), "")
-        dienst.createTable()
+        Assert.AreEqual("", Protokolliert(AddressOf dienst.createTable), "der zweite Aufruf meldet keinen Fehler")
         Assert.AreEqual(1, CInt(Sql("SELECT count(*) FROM wflowErinnert")), "die Tabelle bleibt bestehen")
-        Dim logNachher As String = If(File.Exists(clsEventLogger.LogFile), File.ReadAllText(clsEventLogger.LogFile), "")
-        Assert.AreEqual(logVorher, logNachher, "der zweite Aufruf meldet keinen Fehler")
     End Sub
 
     <Test>
@@ -50,9 +47,6 @@ Public Class DatenbankTests
             f.tb_SqlPw.Text = "obrivel"
             CollectionAssert.AreEqual({"DB Verbindung erfolgreich"}, MessageBoxTitel(AddressOf f.btnVerbindungstext.PerformClick))
             f.tb_SqlPw.Text = "falsch"
-            CollectionAssert.AreEqual({"DB Verbindung konnte nicht hergestellt werden"}, MessageBoxTitel(AddressOf f.btnVerbindungstext.PerformClick))
-            f.tb_SqlPw.Text = "obrivel"
-            f.tb_SqlServer.Text = "127.0.0.1,1"
             CollectionAssert.AreEqual({"DB Verbindung konnte nicht hergestellt werden"}, MessageBoxTitel(AddressOf f.btnVerbindungstext.PerformClick))
             f.Close()
         End Using

@@ -45,6 +45,14 @@ Friend Module Hilfen
         Return Date.Today.AddMinutes(Math.Floor((Date.Now - Date.Today).TotalMinutes) - minuten)
     End Function
 
+    ''' <summary>What the action appended to fenlaVioEvents.log beside obriVel.exe.</summary>
+    Public Function Protokolliert(ByVal aktion As Action) As String
+        Dim datei As String = Path.Combine(Path.GetDirectoryName(GetType(cls_Settings).Assembly.Location), "fenlaVioEvents.log")
+        Dim vorher As Integer = If(File.Exists(datei), File.ReadAllText(datei).Length, 0)
+        aktion()
+        Return If(File.Exists(datei), File.ReadAllText(datei).Substring(vorher), "")
+    End Function
+
     Public Function SmsZeilen() As String()
         Return If(File.Exists("/tmp/obrivel-sms.txt"), File.ReadAllLines("/tmp/obrivel-sms.txt"), New String() {})
     End Function

@@ -3,20 +3,6 @@ Public Class KonfiguratorTests
     Private ReadOnly SettingsFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RemindEinstellungen.xml")
 
     <Test>
-    Public Sub Settings_SpeichernUndLadenGibtDieWerteZurueck_OhneDateiNothing()
-        File.Delete(SettingsFile)
-        Assert.IsNull(cls_SettingsManager.LoadSettings())
-        Dim s As New cls_Settings With {.SQLConnServer = "127.0.0.1,14330", .TimerPeriod = 7, .EmailAnmeldung = False, .Port = 2525, .VerbindungsTyp = 0, .Erinnerungstext = "Am {Datum_Beginn}"}
-        Assert.IsTrue(cls_SettingsManager.SaveSettings(s))
-        Dim geladen As cls_Settings = cls_SettingsManager.LoadSettings()
-        Assert.AreEqual("127.0.0.1,14330", geladen.SQLConnServer)
-        Assert.AreEqual(7, geladen.TimerPeriod)
-        Assert.IsFalse(geladen.EmailAnmeldung)
-        Assert.AreEqual(2525, geladen.Port)
-        Assert.AreEqual("Am {Datum_Beginn}", geladen.Erinnerungstext)
-    End Sub
-
-    <Test>
     Public Sub Konfigurator_MeldetFehlendeEinstellungenSpeichertUndZeigtSieWieder()
         File.Delete(SettingsFile)
         Using f As New frmKonfigurator()

@@ -27,14 +27,14 @@ Public Class TerminTests
         clsSrvBasis.init(ConnectionString)
         Dim dienst As New clsSrvTerminErinnerungen(ConnectionString, 300000, settings)
 
-        dienst.starteErinnerungslauf()
+        Dim protokoll As String = Protokolliert(AddressOf dienst.starteErinnerungslauf)
         Assert.AreEqual(mailsVorher + 2, MailsAn("ta@example.org").Count, "per Benutzer-ID und per Personalnummer")
         Assert.AreEqual(smsVorher + 1, SmsZeilen().Length)
         Assert.AreEqual("004917155566" & vbTab & "Termin" & vbTab & "T-Admin" & vbTab & "Am " & von.ToShortDateString() & " um " & von.ToShortTimeString() &
                         ": Wartung 2, Auftrag A-4711, Monteur Toni Amsel, Sehr geehrte Damen und Herren Muster GmbH, Fixtermin Ja", SmsZeilen().Last())
         Assert.AreEqual("Ja", Sql("SELECT KundenTerminErinnerungErfolgreichVersendet FROM MontStrgTermine WHERE TerminID = 2"))
         Assert.AreEqual(DBNull.Value, Sql("SELECT KundenTerminErinnerungErfolgreichVersendet FROM MontStrgTermine WHERE TerminID = 1"), "ohne Handynummer")
-        StringAssert.Contains("Keine Handynummer angegeben", File.ReadAllText(clsEventLogger.LogFile))
+        StringAssert.Contains("Keine Handynummer angegeben", protokoll)
 
         dienst.starteErinnerungslauf()
         Assert.AreEqual(mailsVorher + 2, MailsAn("ta@example.org").Count, "der überlappende Lauf sendet nicht noch einmal")

@@ -25,8 +25,7 @@ Public Class VersandTests
 
         Dim geschlossen As cls_Settings = MailSettings()
         geschlossen.Port = 1
-        Assert.IsFalse(clsSrvMail.MailVersand("kunde@example.org", "geschlossen", "x", geschlossen))
-        StringAssert.Contains("Problem beim Versand einer eMail.", File.ReadAllText(clsEventLogger.LogFile))
+        StringAssert.Contains("Problem beim Versand einer eMail.", Protokolliert(Sub() Assert.IsFalse(clsSrvMail.MailVersand("kunde@example.org", "geschlossen", "x", geschlossen))))
     End Sub
 
     <Test>
@@ -43,8 +42,9 @@ Public Class VersandTests
             Assert.AreEqual("004917112345" & vbTab & "Test" & vbTab & "TEST" & vbTab & f.tb_SMSText.Text, LetzteSms())
 
             clsSrvBasis.setGrunddatenValue("WebPortalAccount", "kunde,falsch")
-            CollectionAssert.AreEqual({"Fehler beim SMS-Versand"}, MessageBoxTitel(AddressOf f.but_SMSAbschicken.PerformClick))
-            StringAssert.Contains("Anmeldung fehlgeschlagen", File.ReadAllText(clsEventLogger.LogFile))
+            Dim titel As List(Of String) = Nothing
+            StringAssert.Contains("Anmeldung fehlgeschlagen", Protokolliert(Sub() titel = MessageBoxTitel(AddressOf f.but_SMSAbschicken.PerformClick)))
+            CollectionAssert.AreEqual({"Fehler beim SMS-Versand"}, titel)
 
             Sql("DELETE FROM GrdFelde WHERE GrdNummer = 'WebPortalAccount'")
             CollectionAssert.AreEqual({"Kein Web-Portal Account gefunden"}, MessageBoxTitel(AddressOf f.but_SMSAbschicken.PerformClick))

@@ -1,7 +1,7 @@
 ' Stand-in for ComponentOne's grid (C1.Win.C1FlexGrid), which is not to be had here: a plain
 ' owner-drawn WinForms grid with rows and columns that hold values, binding to a DataTable, check
 ' boxes in Boolean columns (a click toggles them and raises CellChecked), outline nodes whose
-' expanding and collapsing raise Before/AfterCollapse and hide the rows below them, row heights,
+' expanding and collapsing call OnBefore/AfterCollapse and hide the rows below them, row heights,
 ' cell rectangles and scrolling by rows.
 Imports System.ComponentModel
 Imports System.Drawing.Design
@@ -10,8 +10,6 @@ Imports System.Text.RegularExpressions
 Namespace C1.Win.C1FlexGrid.Util.BaseControls
     Public Enum BorderStyleEnum
         None
-        Fixed3D
-        FixedSingle
     End Enum
 End Namespace
 
@@ -19,26 +17,17 @@ Namespace C1.Win.C1FlexGrid
 
     Public Enum AllowDraggingEnum
         None
-        Columns
-        Rows
-        Both
     End Enum
 
     Public Enum AllowResizingEnum
         None
-        Columns
-        Rows
-        Both
     End Enum
 
     Public Enum AllowSortingEnum
         None
-        SingleColumn
-        MultiColumn
     End Enum
 
     Public Enum BorderDirEnum
-        Horizontal
         Vertical
     End Enum
 
@@ -66,9 +55,6 @@ Namespace C1.Win.C1FlexGrid
 
     Public Structure CellRange
         Public r1 As Integer
-        Public c1 As Integer
-        Public r2 As Integer
-        Public c2 As Integer
     End Structure
 
     Public Class RangeEventArgs
@@ -188,14 +174,14 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public ReadOnly Property HeightDisplay As Integer
+        Friend ReadOnly Property HeightDisplay As Integer
             Get
                 Return If(Visible, If(_height < 0, Grid.Rows.DefaultSize, _height), 0)
             End Get
         End Property
 
         ''' <summary>Top and bottom in the grid's unscrolled layout.</summary>
-        Public ReadOnly Property Top As Integer
+        Friend ReadOnly Property Top As Integer
             Get
                 Dim y As Integer = 0
                 For i As Integer = 0 To Index - 1
@@ -300,7 +286,7 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Public ReadOnly Property Left As Integer
+        Friend ReadOnly Property Left As Integer
             Get
                 Dim x As Integer = 0
                 For i As Integer = 0 To _grid.Cols.IndexOf(Me) - 1
@@ -373,8 +359,6 @@ Namespace C1.Win.C1FlexGrid
         Public Property ScrollBars As ScrollBars
         Public Property StyleInfo As String
 
-        Public Event BeforeCollapse As EventHandler(Of RowColEventArgs)
-        Public Event AfterCollapse As EventHandler(Of RowColEventArgs)
         Public Event CellChecked As EventHandler(Of RowColEventArgs)
         Public Event AfterAddRow As EventHandler(Of RowColEventArgs)
         Public Event AfterResizeColumn As EventHandler(Of RowColEventArgs)
@@ -393,10 +377,7 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         ''' <summary>Reads "count,fixed,…,Columns:n{Visible:False;Width:w;}…" as far as these parts go.</summary>
-        Public Property ColumnInfo As String
-            Get
-                Return Cols.Count & "," & Cols.Fixed
-            End Get
+        Public WriteOnly Property ColumnInfo As String
             Set(ByVal value As String)
                 Dim head As String() = value.Split(","c)
                 Cols.Count = Integer.Parse(head(0))
@@ -459,8 +440,7 @@ Namespace C1.Win.C1FlexGrid
         ''' <summary>Moves the cursor; BeforeRowColChange may cancel, EnterCell follows.</summary>
         Public Overloads Sub [Select](ByVal newRow As Integer, ByVal newCol As Integer)
             If newRow = _row AndAlso newCol = _col Then Return
-            Dim e As New RangeEventArgs(New CellRange With {.r1 = _row, .c1 = _col, .r2 = _row, .c2 = _col},
-                                        New CellRange With {.r1 = newRow, .c1 = newCol, .r2 = newRow, .c2 = newCol})
+            Dim e As New RangeEventArgs(New CellRange With {.r1 = _row}, New CellRange With {.r1 = newRow})
             RaiseEvent BeforeRowColChange(Me, e)
             If e.Cancel Then Return
             _row = newRow
@@ -553,11 +533,9 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         Protected Overridable Sub OnBeforeCollapse(ByVal e As RowColEventArgs)
-            RaiseEvent BeforeCollapse(Me, e)
         End Sub
 
         Protected Overridable Sub OnAfterCollapse(ByVal e As RowColEventArgs)
-            RaiseEvent AfterCollapse(Me, e)
         End Sub
 
         Friend Sub RaiseBeforeCollapse(ByVal e As RowColEventArgs)
@@ -615,11 +593,6 @@ Namespace C1.Win.C1FlexGrid
                 Rows(r)(c) = Not (v IsNot Nothing AndAlso v IsNot DBNull.Value AndAlso CBool(v))
                 RaiseEvent CellChecked(Me, New RowColEventArgs(r, c))
             End If
-        End Sub
-
-        Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
-            MyBase.OnMouseWheel(e)
-            TopRow = TopRow - Math.Sign(e.Delta) * 3
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)

@@ -10,11 +10,9 @@ Imports Npgsql
 Imports NpgsqlTypes
 
 Module modMain
-    ''' <summary>Arguments: [port] [PostgreSQL host] [PostgreSQL port]; defaults 14330 127.0.0.1 5432.</summary>
+    ''' <summary>Argument: [port], default 14330. PostgreSQL is expected on 127.0.0.1:5432.</summary>
     Sub Main(ByVal args() As String)
         Dim port As Integer = If(args.Length > 0, Integer.Parse(args(0)), 14330)
-        TdsSession.PgHost = If(args.Length > 1, args(1), "127.0.0.1")
-        TdsSession.PgPort = If(args.Length > 2, Integer.Parse(args(2)), 5432)
         Dim listener As New TcpListener(IPAddress.Loopback, port)
         listener.Start()
         Console.WriteLine("SQL Server stand-in listening on 127.0.0.1," & port)
@@ -28,8 +26,6 @@ Module modMain
 End Module
 
 Public Class TdsSession
-    Public Shared PgHost As String = "127.0.0.1"
-    Public Shared PgPort As Integer = 5432
     Private Const PacketSize As Integer = 4096
     ' Latin1_General, case-insensitive, accent-sensitive (LCID 0x0409, sort id 52).
     Private Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
@@ -58,7 +54,6 @@ Public Class TdsSession
                         Dim parameters As New List(Of KeyValuePair(Of String, Object))
                         Dim sql As String = ReadRpc(payload, parameters)
                         Execute(sql, parameters, True)
-                    Case &H6 : SendTokens(Done(&HFD, &H20, 0, 0))
                     Case Else : SendTokens(ErrorToken(50000, "TDS-Nachricht " & type & " wird nicht unterstützt.", 16), Done(&HFD, 2, 0, 0))
                 End Select
             Loop
@@ -153,7 +148,7 @@ Public Class TdsSession
         Next
         If database = "" Then database = user
         Try
-            Dim csb As New NpgsqlConnectionStringBuilder With {.Host = PgHost, .Port = PgPort, .Username = user, .Password = Encoding.Unicode.GetString(password), .Database = database, .Pooling = False}
+            Dim csb As New NpgsqlConnectionStringBuilder With {.Host = "127.0.0.1", .Port = 5432, .Username = user, .Password = Encoding.Unicode.GetString(password), .Database = database, .Pooling = False}
             pg = New NpgsqlConnection(csb.ConnectionString)
             pg.Open()
             PrepareDatabase(database)
@@ -282,12 +277,7 @@ Public Class TdsSession
     Private Shared Function PgParameter(ByVal value As Object) As NpgsqlParameter
         Dim p As New NpgsqlParameter With {.Value = If(value, DBNull.Value)}
         Select Case True
-            Case TypeOf value Is Integer, TypeOf value Is Boolean
-                p.Value = Convert.ToInt32(value)
-                p.NpgsqlDbType = NpgsqlDbType.Integer
-            Case TypeOf value Is Long : p.NpgsqlDbType = NpgsqlDbType.Bigint
-            Case TypeOf value Is Double : p.NpgsqlDbType = NpgsqlDbType.Double
-            Case TypeOf value Is Decimal : p.NpgsqlDbType = NpgsqlDbType.Numeric
+            Case TypeOf value Is Integer : p.NpgsqlDbType = NpgsqlDbType.Integer
             Case TypeOf value Is Date : p.NpgsqlDbType = NpgsqlDbType.Timestamp
             Case Else
                 ' Text and NULL go as "unknown", so that PostgreSQL converts them to the column's type as SQL Server would.
@@ -346,7 +336,7 @@ Public Class TdsSession
         Return Token(&HAA, w.ToArray())
     End Function
 
-    ''' <summary>Column types: integers, bit, float and datetime as such, everything else as nvarchar(max).</summary>
+    ''' <summary>Column types: int, bigint and datetime as such, everything else as nvarchar(max).</summary>
     Private Shared Function ColumnMetadata(ByVal reader As NpgsqlDataReader) As Byte()
         Dim w As New TokenWriter
         w.Byte1(&H81)
@@ -358,9 +348,6 @@ Public Class TdsSession
             Select Case True
                 Case t Is GetType(Integer) : w.Raw(New Byte() {&H26, 4})
                 Case t Is GetType(Long) : w.Raw(New Byte() {&H26, 8})
-                Case t Is GetType(Short) : w.Raw(New Byte() {&H26, 2})
-                Case t Is GetType(Boolean) : w.Raw(New Byte() {&H68, 1})
-                Case t Is GetType(Double), t Is GetType(Decimal), t Is GetType(Single) : w.Raw(New Byte() {&H6D, 8})
                 Case t Is GetType(Date) : w.Raw(New Byte() {&H6F, 8})
                 Case Else
                     w.Raw(New Byte() {&HE7, &HFF, &HFF})
@@ -378,13 +365,10 @@ Public Class TdsSession
             Dim t As Type = reader.GetFieldType(i)
             Dim isNull As Boolean = reader.IsDBNull(i)
             Select Case True
-                Case t Is GetType(Integer), t Is GetType(Long), t Is GetType(Short), t Is GetType(Boolean)
-                    Dim size As Integer = If(t Is GetType(Integer), 4, If(t Is GetType(Long), 8, If(t Is GetType(Short), 2, 1)))
+                Case t Is GetType(Integer), t Is GetType(Long)
+                    Dim size As Integer = If(t Is GetType(Integer), 4, 8)
                     w.Byte1(CByte(If(isNull, 0, size)))
                     If Not isNull Then w.Raw(BitConverter.GetBytes(Convert.ToInt64(reader.GetValue(i))), size)
-                Case t Is GetType(Double), t Is GetType(Decimal), t Is GetType(Single)
-                    w.Byte1(CByte(If(isNull, 0, 8)))
-                    If Not isNull Then w.Raw(BitConverter.GetBytes(Convert.ToDouble(reader.GetValue(i))))
                 Case t Is GetType(Date)
                     w.Byte1(CByte(If(isNull, 0, 8)))
                     If Not isNull Then
@@ -482,69 +466,22 @@ Friend Class TokenReader
     Public Function TypedValue() As Object
         Dim type As Byte = Byte1()
         Select Case type
-            Case &H26, &H68, &H6D, &H6F, &H6E ' INTN, BITN, FLTN, DATETIMN, MONEYN
+            Case &H26, &H6F ' INTN, DATETIMN
                 Byte1()
-                Dim length As Integer = Byte1()
-                If length = 0 Then Return DBNull.Value
-                Dim b As Byte() = Bytes(length)
-                Select Case type
-                    Case &H68 : Return b(0) <> 0
-                    Case &H6D : Return If(length = 4, CDbl(BitConverter.ToSingle(b, 0)), BitConverter.ToDouble(b, 0))
-                    Case &H6F
-                        Return New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(b, 0)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(b, 4) / 0.3))
-                    Case &H6E : Return CDec(If(length = 4, BitConverter.ToInt32(b, 0), (CLng(BitConverter.ToInt32(b, 0)) << 32) Or BitConverter.ToUInt32(b, 4))) / 10000D
-                    Case Else
-                        Select Case length
-                            Case 1 : Return CInt(b(0))
-                            Case 2 : Return CInt(BitConverter.ToInt16(b, 0))
-                            Case 4 : Return BitConverter.ToInt32(b, 0)
-                            Case Else : Return BitConverter.ToInt64(b, 0)
-                        End Select
-                End Select
-            Case &H6A, &H6C ' DECIMALN, NUMERICN
-                Byte1() : Byte1()
-                Dim scale As Integer = Byte1()
-                Dim length As Integer = Byte1()
-                If length = 0 Then Return DBNull.Value
-                Dim sign As Byte = Byte1()
-                Dim b As Byte() = Bytes(length - 1)
-                Dim value As Decimal = 0
-                For i As Integer = b.Length - 1 To 0 Step -1
-                    value = value * 256 + b(i)
-                Next
-                value /= CDec(Math.Pow(10, scale))
-                Return If(sign = 1, value, -value)
-            Case &HE7, &HEF, &HA7, &HAF ' NVARCHAR, NCHAR, VARCHAR, CHAR
-                Dim maxLength As Integer = Word()
-                Bytes(5)
-                Dim data As Byte()
-                If maxLength = &HFFFF Then
-                    data = Plp()
-                Else
-                    Dim length As Integer = Word()
-                    data = If(length = &HFFFF, Nothing, Bytes(length))
-                End If
-                If data Is Nothing Then Return DBNull.Value
-                Return If(type = &HE7 OrElse type = &HEF, Encoding.Unicode.GetString(data), Encoding.GetEncoding(1252).GetString(data))
+                Dim b As Byte() = Bytes(Byte1())
+                If type = &H26 Then Return BitConverter.ToInt32(b, 0)
+                Return New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(b, 0)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(b, 4) / 0.3))
+            Case &HE7 ' NVARCHAR
+                Word() : Bytes(5) ' max length, collation
+                Dim length As Integer = Word()
+                If length = &HFFFF Then Return DBNull.Value
+                Return Encoding.Unicode.GetString(Bytes(length))
             Case &H63 ' NTEXT
                 Int32()
                 Bytes(5)
-                Dim length As Integer = Int32()
-                If length = -1 Then Return DBNull.Value
-                Return Encoding.Unicode.GetString(Bytes(length))
+                Return Encoding.Unicode.GetString(Bytes(Int32()))
             Case Else
                 Throw New NotSupportedException("Parametertyp 0x" & type.ToString("X2") & " wird nicht unterstützt.")
         End Select
-    End Function
-
-    Private Function Plp() As Byte()
-        pos += 8
-        If BitConverter.ToUInt64(p, pos - 8) = ULong.MaxValue Then Return Nothing
-        Dim ms As New MemoryStream
-        Do
-            Dim chunk As Integer = Int32()
-            If chunk = 0 Then Return ms.ToArray()
-            ms.Write(Bytes(chunk), 0, chunk)
-        Loop
     End Function
 End Class
