@@ -45,7 +45,6 @@ Namespace C1.Win.C1FlexGrid
         Inherits EventArgs
         Public ReadOnly Row As Integer
         Public ReadOnly Col As Integer
-        Public Cancel As Boolean
 
         Public Sub New(ByVal row As Integer, ByVal col As Integer)
             Me.Row = row
@@ -90,7 +89,7 @@ Namespace C1.Win.C1FlexGrid
             _row = row
         End Sub
 
-        ''' <summary>Setting it raises BeforeCollapse, shows or hides the rows below, then raises AfterCollapse.</summary>
+        ''' <summary>Setting it calls OnBeforeCollapse, shows or hides the rows below, then calls OnAfterCollapse.</summary>
         Public Property Expanded As Boolean
             Get
                 Return _expanded
@@ -100,7 +99,6 @@ Namespace C1.Win.C1FlexGrid
                 Dim grid As C1FlexGrid = _row.Grid
                 Dim e As New RowColEventArgs(_row.Index, grid.Tree.Column)
                 grid.RaiseBeforeCollapse(e)
-                If e.Cancel Then Return
                 _expanded = value
                 grid.LayoutNodes()
                 grid.RaiseAfterCollapse(New RowColEventArgs(_row.Index, grid.Tree.Column))
@@ -306,7 +304,7 @@ Namespace C1.Win.C1FlexGrid
     Public Class ColumnCollection
         Private ReadOnly _grid As C1FlexGrid
         Private ReadOnly _cols As New List(Of Column)
-        Public Property Fixed As Integer = 1
+        Friend Property Fixed As Integer = 1
 
         Friend Sub New(ByVal grid As C1FlexGrid)
             _grid = grid
