@@ -74,22 +74,29 @@ Public Class EingabeTests
         End Using
     End Sub
 
+    ''' <summary>A master/child grid with a child grid and two records, on the form.</summary>
+    Private Shared Function ZweiDatensaetze(ByVal f As Form) As fenlaVioMasterChildGrid
+        Dim g As New fenlaVioMasterChildGrid
+        g.Cols.Count = 2
+        g.bnChildGrid = New C1FlexGrid
+        g.bnAddRow(0)
+        g.bnAddRow(0)
+        g.SetBounds(0, 0, 300, 300)
+        f.Controls.Add(g)
+        Return g
+    End Function
+
     <Test>
     Public Sub MasterChildGrid_AufklappenFuelltUndZeigtDasKindUnterDerZeile()
-        Using f As New Form, g As New fenlaVioMasterChildGrid
-            g.Cols.Count = 2
-            g.bnChildGrid = New C1FlexGrid
+        Using f As New Form
+            Dim g As fenlaVioMasterChildGrid = ZweiDatensaetze(f)
             Dim gefuellt As New List(Of Integer)
             AddHandler g.bnFillChildGrid, Sub(zeile As Integer)
                                               gefuellt.Add(zeile)
                                               g.bnChildGrid.Rows.Count = 3
                                           End Sub
-            g.bnAddRow(0)
-            g.bnAddRow(0)
             Assert.AreEqual(5, g.Rows.Count)
             Assert.IsFalse(g.Rows(2).Visible, "Detailzeile zugeklappt")
-            g.SetBounds(0, 0, 300, 300)
-            f.Controls.Add(g)
             f.Show()
 
             g.Rows(1).Node.Expanded = True
@@ -109,13 +116,8 @@ Public Class EingabeTests
 
     <Test>
     Public Sub MasterChildGrid_KlickAufDenBaumKlapptNurDatensaetze()
-        Using f As New Form, g As New fenlaVioMasterChildGrid
-            g.Cols.Count = 2
-            g.bnChildGrid = New C1FlexGrid
-            g.bnAddRow(0)
-            g.bnAddRow(0)
-            g.SetBounds(0, 0, 300, 300)
-            f.Controls.Add(g)
+        Using f As New Form
+            Dim g As fenlaVioMasterChildGrid = ZweiDatensaetze(f)
             f.Show()
 
             FilterTests.Klick(g, 3, 0)

@@ -42,9 +42,7 @@ Public Class VersandTests
             Assert.AreEqual("004917112345" & vbTab & "Test" & vbTab & "TEST" & vbTab & f.tb_SMSText.Text, LetzteSms())
 
             clsSrvBasis.setGrunddatenValue("WebPortalAccount", "kunde,falsch")
-            Dim titel As List(Of String) = Nothing
-            StringAssert.Contains("Anmeldung fehlgeschlagen", Protokolliert(Sub() titel = MessageBoxTitel(AddressOf f.but_SMSAbschicken.PerformClick)))
-            CollectionAssert.AreEqual({"Fehler beim SMS-Versand"}, titel)
+            StringAssert.Contains("Anmeldung fehlgeschlagen", Protokolliert(Sub() CollectionAssert.AreEqual({"Fehler beim SMS-Versand"}, MessageBoxTitel(AddressOf f.but_SMSAbschicken.PerformClick))))
 
             Sql("DELETE FROM GrdFelde WHERE GrdNummer = 'WebPortalAccount'")
             CollectionAssert.AreEqual({"Kein Web-Portal Account gefunden"}, MessageBoxTitel(AddressOf f.but_SMSAbschicken.PerformClick))
