@@ -31,6 +31,7 @@ Public Class fenlaVioLohnArt
         myLohnArtSrv = New clsLohnartSrv
 
         laden()
+        Return True
     End Function
 
     Public Function Init(ByVal oInit As clsFenlaVioInit, ByRef sParam As String) As Boolean Implements IBnInit.Init
@@ -39,6 +40,7 @@ Public Class fenlaVioLohnArt
         myLohnArtSrv = New clsLohnartSrv
 
         laden()
+        Return True
     End Function
 
     Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean) As Boolean Implements IBnInit.Init
@@ -47,6 +49,7 @@ Public Class fenlaVioLohnArt
         myLohnArtSrv = New clsLohnartSrv
 
         laden()
+        Return True
     End Function
 
     Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean, ByRef sParam As String) As Boolean Implements IBnInit.Init
@@ -55,6 +58,7 @@ Public Class fenlaVioLohnArt
         myLohnArtSrv = New clsLohnartSrv
 
         laden()
+        Return True
     End Function
 #End Region
 
@@ -119,7 +123,7 @@ Public Class fenlaVioLohnArt
 #Region "IC1EmbeddedEditor"
 
     Public Function C1EditorFormat(ByVal value As Object, ByVal mask As String) As String Implements C1.Win.C1FlexGrid.IC1EmbeddedEditor.C1EditorFormat
-        Return value.ToString
+        Return Convert.ToString(value)
     End Function
 
     Public Function C1EditorGetStyle() As System.Drawing.Design.UITypeEditorEditStyle Implements C1.Win.C1FlexGrid.IC1EmbeddedEditor.C1EditorGetStyle

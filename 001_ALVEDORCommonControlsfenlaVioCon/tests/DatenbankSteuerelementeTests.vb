@@ -32,17 +32,25 @@ Public Class DatenbankSteuerelementeTests
     End Sub
 
     <Test>
-    Public Sub LohnArt_OhnePersonalDb_ProtokolliertUndBleibtLeer()
+    Public Sub LohnArt_OhnePersonalDb_ProtokolliertBleibtLeerUndLaedtSpaeter()
         Dim leer As String = Path.Combine(Ordner, "ohnePersonal")
         Directory.CreateDirectory(leer)
         File.Delete(Path.Combine(leer, "fenlaVioErrorLog.log"))
+        File.Delete(Path.Combine(leer, "Personal.db"))
         Servers.clsDBSrv.DBSrv.Dispose() ' the shared server keeps the path of its first use
         Try
+            Dim srv As New Servers.clsLohnartSrv
             Using l As New fenlaVioLohnArt
                 l.Init(leer, "", False)
                 Assert.AreEqual(0, l.Controls.OfType(Of ComboBox).Single().Items.Count)
+                Assert.AreEqual("", l.C1EditorFormat(Nothing, ""), "leere Zelle")
             End Using
             StringAssert.Contains("SqliteException", File.ReadAllText(Path.Combine(leer, "fenlaVioErrorLog.log")))
+            Assert.AreEqual(0, srv(True, False).Length)
+
+            File.Copy(Path.Combine(Ordner, "Personal.db"), Path.Combine(leer, "Personal.db"))
+            Assert.AreEqual(2, srv(True, False).Length, "nach dem Fehler neu geladen")
+            Assert.AreEqual(1, srv(False, False).Length, "andere Anzeigeart")
         Finally
             Servers.clsDBSrv.DBSrv.Dispose()
             Dim init As New clsFenlaVioInit(Ordner, "", False)

@@ -78,7 +78,10 @@ Friend Class clsDBSrv
           myPersonalDB.OpenDatabase(myPersonalPfad, 0, False, "", "")
         End If
         Return myPersonalDB
-      Catch ex As ArithmeticException
+      Catch ex As Exception
+        ' A connection that failed to open is not kept, so the next access tries again.
+        If myPersonalDB IsNot Nothing Then myPersonalDB.Dispose()
+        myPersonalDB = Nothing
         Throw New DataException(My.Resources.Ausnahmentexte.ZugriffsFehler, ex)
       End Try
     End Get

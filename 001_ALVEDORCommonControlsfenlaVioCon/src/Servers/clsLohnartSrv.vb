@@ -9,16 +9,22 @@ Namespace Servers
 Friend Class clsLohnartSrv
 #Region "Declarations"
   Private myLohnarten() As clsLohnart
+  Private myUnproduktiv As Boolean
+  Private myInaktiv As Boolean
+  Private myGeladen As Boolean
 #End Region
 
 #Region "Properties"
   ''' <summary>
-  ''' Default property, so callers can write srv(bUnproduktiv, bInaktiv).
+  ''' Default property, so callers can write srv(bUnproduktiv, bInaktiv). The list is loaded again
+  ''' for other flags, and after a load that failed.
   ''' </summary>
   Default Friend ReadOnly Property Lohnarten(ByVal bUnproduktiv As Boolean, ByVal bInaktiv As Boolean) As clsLohnart()
     Get
-      If myLohnarten Is Nothing Then
-        ladeLohnarten(bUnproduktiv, bInaktiv)
+      If Not myGeladen OrElse bUnproduktiv <> myUnproduktiv OrElse bInaktiv <> myInaktiv Then
+        myGeladen = ladeLohnarten(bUnproduktiv, bInaktiv)
+        myUnproduktiv = bUnproduktiv
+        myInaktiv = bInaktiv
       End If
       Return myLohnarten
     End Get
@@ -59,6 +65,7 @@ Friend Class clsLohnartSrv
         oList.Add(oLohnart)
         oRs.MoveNext(1)
       Loop
+      ladeLohnarten = True
     Catch ex As DataException
       clsFenlaVioErrorLog.Init(fenlaVioBasis.clsFenlaVioInit.AppPath, fenlaVioBasis.clsFenlaVioInit.LoginInfo, fenlaVioBasis.clsFenlaVioInit.EigeneGrundDaten)
       ' OpenPersonalDB wraps the real cause, so the inner exception is logged.
