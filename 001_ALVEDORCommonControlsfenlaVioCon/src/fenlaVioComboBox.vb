@@ -23,10 +23,11 @@ Public Class fenlaVioComboBox
 	Private Sub fenlaVioComboBox_DropDown(sender As Object, e As System.EventArgs) Handles Me.DropDown
 		Dim gfx As Graphics = Me.CreateGraphics()
 
-		For Each Item As String In Items
-			Dim itemWidth As Integer = CInt(gfx.MeasureString(Item, Me.Font, MaximaleBreiteInPixeln).Width) + 1
+		For Each Item As Object In Items
+			Dim itemWidth As Integer = CInt(gfx.MeasureString(GetItemText(Item), Me.Font, MaximaleBreiteInPixeln).Width) + 1
 
 			If DropDownWidth < itemWidth Then DropDownWidth = itemWidth
 		Next
+		gfx.Dispose()
 	End Sub
 End Class

@@ -60,7 +60,7 @@ Public Class fenlaVioDateInput
 
 	<Category("Verhalten")> _
 	<Description("Gibt an, ob ein NULL-Wert in das Steuerelement eingegeben werden kann.")> _
-	<DefaultValue(False)> _
+	<DefaultValue(True)> _
 	Public Property AllowNullValue() As Boolean
 		Get
 			Return m_bAllowNullValue
@@ -139,6 +139,7 @@ Public Class fenlaVioDateInput
 	Protected Overrides Sub OnResize(ByVal e As EventArgs)
 		C1dtDateInput.Width = Me.Width
 		Me.Height = C1dtDateInput.Height
+		MyBase.OnResize(e)
 	End Sub
 
 	Public Overrides Function ToString() As String

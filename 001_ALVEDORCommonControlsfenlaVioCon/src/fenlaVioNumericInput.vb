@@ -35,21 +35,19 @@ Public Class fenlaVioNumericInput
                     C1numNumericInput.FormatType = FormatTypeEnum.Currency
             End Select
             ' Wert aktualisieren
+            m_dValue = Me.Value
             C1numNumericInput.Value = 0
             ' Setting 0 first makes this assignment a real change, so the text is redrawn in the
-            ' new format. m_dValue changes only in the Value setter, so a number typed since then
-            ' is replaced by the last value set in code.
+            ' new format. The current value, typed or set in code, is kept.
             C1numNumericInput.Value = m_dValue
 
             ' Spin buttons with step 1 are shown only for whole numbers in Numeric format.
-            ' Otherwise all buttons go, including the calculator drop-down. Whichever of
-            ' bnDisplayFormat, DecimalPlaces or bnCalculatorEnabled is set last decides the
-            ' buttons.
+            ' Otherwise only the calculator drop-down is shown, while bnCalculatorEnabled is set.
             If m_nDisplayFormat = enuDisplayFormat.Numeric And m_nDecimalPlaces = 0 Then
                 C1numNumericInput.VisibleButtons = DropDownControlButtonFlags.UpDown
                 C1numNumericInput.Increment = 1
             Else
-                C1numNumericInput.VisibleButtons = DropDownControlButtonFlags.None
+                C1numNumericInput.VisibleButtons = If(m_bCalculatorEnabled, DropDownControlButtonFlags.DropDown, DropDownControlButtonFlags.None)
             End If
         End Set
     End Property
@@ -144,6 +142,7 @@ Public Class fenlaVioNumericInput
                     C1numNumericInput.CustomFormat = "#,###,##0.0000"
             End Select
             ' Wert aktualisieren
+            m_dValue = Me.Value
             C1numNumericInput.Value = 0
             C1numNumericInput.Value = m_dValue
 
@@ -151,7 +150,7 @@ Public Class fenlaVioNumericInput
                 C1numNumericInput.VisibleButtons = DropDownControlButtonFlags.UpDown
                 C1numNumericInput.Increment = 1
             Else
-                C1numNumericInput.VisibleButtons = DropDownControlButtonFlags.None
+                C1numNumericInput.VisibleButtons = If(m_bCalculatorEnabled, DropDownControlButtonFlags.DropDown, DropDownControlButtonFlags.None)
             End If
         End Set
     End Property
@@ -164,13 +163,10 @@ Public Class fenlaVioNumericInput
         Set(ByVal value As Boolean)
             ' Wenn aktueller Wert mit zu setztendem identisch -> Abbruch
             If C1numNumericInput.ReadOnly = value Then Exit Property
-            ' This is raised before the inner control changes, so a handler reading ReadOnly still
-            ' sees the old value. The check above means it fires only on a real change.
-            RaiseEvent ReadOnlyChanged(Me, New System.EventArgs())
             If value = True Then
                 ' In read-only mode the frame is dropped so the field looks like plain text.
                 C1numNumericInput.BorderStyle = BorderStyle.None ' wichtig!
-                C1numNumericInput.BackColor = BackColor
+                C1numNumericInput.BackColor = MyBase.BackColor
             Else
                 C1numNumericInput.BorderStyle = BorderStyle.Fixed3D  ' wichtig!!
                 C1numNumericInput.BackColor = SystemColors.Window
@@ -178,6 +174,9 @@ Public Class fenlaVioNumericInput
             ' Repaints the area where the frame was drawn.
             Me.Invalidate()
             C1numNumericInput.ReadOnly = value
+            ' Raised after the change, so a handler reading ReadOnly sees the new value. The check
+            ' above means it fires only on a real change.
+            RaiseEvent ReadOnlyChanged(Me, New System.EventArgs())
         End Set
     End Property
     Private bFirstClick As Boolean = False
@@ -201,6 +200,7 @@ Public Class fenlaVioNumericInput
         ' does not stick. Only the width is passed on.
         Me.Height = C1numNumericInput.Height
         C1numNumericInput.Width = Me.Width
+        MyBase.OnResize(e)
     End Sub
 
     Protected Overrides Sub OnBackColorChanged(ByVal e As System.EventArgs)

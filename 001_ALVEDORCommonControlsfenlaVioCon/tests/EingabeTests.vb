@@ -26,6 +26,8 @@ Public Class EingabeTests
             Assert.AreEqual(Date.MinValue, d.Value)
             Assert.AreEqual("", d.bnDateAsSQL)
             Assert.Throws(Of ReadOnlyException)(Sub() d.Text = "1.1.2020")
+            d.AllowNullValue = False
+            Assert.IsTrue(TypeDescriptor.GetProperties(d)("AllowNullValue").ShouldSerializeValue(d), "der Designer speichert False")
         End Using
     End Sub
 
@@ -39,12 +41,28 @@ Public Class EingabeTests
             n.DecimalPlaces = 0
             Assert.AreEqual("1.235", n.Text)
             Assert.Throws(Of ArgumentOutOfRangeException)(Sub() n.DecimalPlaces = -1)
-            Dim gemeldet As Integer = 0
-            AddHandler n.ReadOnlyChanged, Sub() gemeldet += 1
+            Dim gemeldet As New List(Of Boolean)
+            AddHandler n.ReadOnlyChanged, Sub() gemeldet.Add(n.ReadOnly)
+            n.BackColor = Drawing.Color.Yellow
             n.ReadOnly = True
             n.ReadOnly = True
             Assert.IsTrue(n.ReadOnly)
-            Assert.AreEqual(1, gemeldet, "nur bei einer Änderung")
+            CollectionAssert.AreEqual({True}, gemeldet, "nur bei einer Änderung, mit dem neuen Wert")
+            Assert.AreEqual(Drawing.Color.Yellow, n.BackColor, "nur lesbar mit dem eigenen Hintergrund")
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub Zahl_FormatwechselBehaeltGetipptenWertUndRechner()
+        Using n As New fenlaVioNumericInput
+            n.bnCalculatorEnabled = True
+            n.DecimalPlaces = 2
+            Assert.AreEqual(C1.Win.C1Input.DropDownControlButtonFlags.DropDown, n.C1numNumericInput.VisibleButtons, "der Rechner bleibt")
+            n.Value = 5
+            n.C1numNumericInput.Text = "77,5"
+            n.C1numNumericInput.UpdateValueWithCurrentText() ' as leaving the field does
+            n.bnDisplayFormat = fenlaVioNumericInput.enuDisplayFormat.Currency
+            Assert.AreEqual(77.5, n.Value)
         End Using
     End Sub
 
@@ -64,7 +82,7 @@ Public Class EingabeTests
     <Test>
     Public Sub ComboBox_WirdBeimAufklappenBisZumLaengstenEintragBreiter()
         Using f As New Form, c As New fenlaVioComboBox With {.Width = 60}
-            c.Items.AddRange({"kurz", "ein ziemlich langer Eintrag", New String("x"c, 200)})
+            c.Items.AddRange({"kurz", New Drawing.Point(1, 2), "ein ziemlich langer Eintrag", New String("x"c, 200)})
             f.Controls.Add(c)
             f.Show()
             c.DroppedDown = True
