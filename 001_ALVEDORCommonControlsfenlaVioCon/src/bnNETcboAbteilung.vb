@@ -34,6 +34,8 @@ Public Class bnNETcboAbteilung
 			qConn.OpenDatabase(Path2Journale)
 		Catch ex As Exception
 			MessageBox.Show("Fehler beim Öffnen der Journal-Datenbank!", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+			qRS.Dispose()
+			qConn.Dispose()
 			Return False
 		End Try
 
@@ -42,6 +44,8 @@ Public Class bnNETcboAbteilung
 			qRS.SQL("SELECT AbtNr, AbtText FROM ErlGrp ORDER BY AbtNr", "GetAbteilungen")
 		Catch ex As Exception
 			MessageBox.Show("Fehler beim Abfragen der Abteilungen!", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+			qRS.Dispose()
+			qConn.Dispose()
 			Return False
 		End Try
 
@@ -58,6 +62,8 @@ Public Class bnNETcboAbteilung
 			End With
 		Catch ex As Exception
 			MessageBox.Show("Fehler beim Anzeigen der Abteilungen!", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+			qRS.Dispose()
+			qConn.Dispose()
 			Return False
 		End Try
 

@@ -45,7 +45,7 @@ Partial Class fenlaVioMonthPicker
         '
         Me.udYear.Dock = System.Windows.Forms.DockStyle.Right
         Me.udYear.Location = New System.Drawing.Point(92, 0)
-        Me.udYear.Maximum = New Decimal(New Integer() {2099, 0, 0, 0})
+        Me.udYear.Maximum = New Decimal(New Integer() {9999, 0, 0, 0})
         Me.udYear.MinimumSize = New System.Drawing.Size(60, 0)
         Me.udYear.Name = "udYear"
         Me.udYear.Size = New System.Drawing.Size(60, 20)

@@ -29,6 +29,8 @@ Public Property bnShowAll() As Boolean
             Else
                 If CStr(cboMonth.Items(0)) = ALL Then
                     cboMonth.Items.RemoveAt(0)
+                    ' Without the whole-year entry, month 0 becomes January.
+                    If m_nMonth = 0 Then bnMonth = 1
                 End If
             End If
         End Set

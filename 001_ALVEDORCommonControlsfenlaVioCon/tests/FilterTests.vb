@@ -84,6 +84,11 @@ Public Class FilterTests
             f.btnOK.PerformClick()
         End Using
         CollectionAssert.AreEqual({"Aalen", "Überlingen", "Ulm"}, werte, "leere Suche wählt alle, zwei abgewählt")
+
+        werte.RemoveAt(0)
+        Using f As frmFilterBaseForm = PopUp(uc, werte)
+            Assert.AreEqual(DBNull.Value, uc.C1FlexGrid1.Rows(0)(1), "wieder geöffnet: teilweise gewählt")
+        End Using
     End Sub
 
     <Test>

@@ -35,6 +35,8 @@ Public Class SteuerelementeTests
             m.bnMonth = 0
             Assert.AreEqual("1.1.2024", m.bnDateBegin)
             Assert.AreEqual("#12/31/2024#", m.bnDateEndAsSQL)
+            m.bnShowAll = False
+            Assert.AreEqual("31.1.2024", m.bnDateEnd, "ohne <alle> der Januar")
         End Using
     End Sub
 

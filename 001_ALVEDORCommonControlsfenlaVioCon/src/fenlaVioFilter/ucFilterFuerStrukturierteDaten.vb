@@ -96,11 +96,12 @@ Public Class ucFilterFuerStrukturierteDaten
 
     ''' <summary>
     ''' The handler is detached while rows are checked by code, so those changes do not alter
-    ''' iRowSelected.
+    ''' iRowSelected, which counts the rows checked here from 0.
     ''' </summary>
     Sub WerteAnzeigen() Implements IFenlaVioFilterControl.WerteAnzeigen
         ' Controls-Events abmelden
         RemoveHandler C1FlexGrid1.CellChecked, AddressOf C1FlexGrid1_CellChecked
+        iRowSelected = 0
         ' Datenquelle zuweisen bzw. Daten laden
         ' -----------------------------------------------
         C1FlexGrid1.DataSource = _DataTable

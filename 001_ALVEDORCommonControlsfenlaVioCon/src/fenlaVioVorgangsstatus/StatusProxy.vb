@@ -173,7 +173,7 @@ Namespace fenlaVioVorgangsstatus
                 .Nummer = 8000
                 .NummerOriginal = 13
                 .StatusOriginal = 9
-                .SortIndex = ErmittleSortIndex("ProjSort8", 13)
+                .SortIndex = ErmittleSortIndex("ProjSort9", 13)
             End With
             statusListe.Add(stat)
 
