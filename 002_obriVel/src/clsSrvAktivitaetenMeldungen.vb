@@ -244,10 +244,11 @@ END
                             ' flag and field 7 the type restriction flag. Field 8 holds the types
                             ' separated by "|", and field 9 the own follow-ups flag. Field 10
                             ' holds the priority limits separated by "|", and field 11 the info
-                            ' copies flag. Field 9 is read only with at least 10 parts, and fields
-                            ' 10 and 11 only with at least 12.
+                            ' copies flag. An entry with fewer than 9 parts is skipped. Field 9 is
+                            ' read only with at least 10 parts, and fields 10 and 11 only with at
+                            ' least 12.
                             Dim alPars() As String = sPars.Split(";"c)
-                            If alPars.Length >= 7 Then
+                            If alPars.Length >= 9 Then
                                 mt.Aktiv = Integer.Parse(alPars(0))
                                 mt.BenutzerID = alPars(1)
                                 mt.ErinnerungsArt = Integer.Parse(alPars(2))
@@ -388,9 +389,9 @@ END
     Private Function getDicAktivitaetenMeldungen(locConnection As SqlConnection) As Dictionary(Of String, AktivitaetenMeldung)
         Dim Liste As New Dictionary(Of String, AktivitaetenMeldung)
         Dim returnthis As Boolean = True
+        Dim locReader As SqlDataReader = Nothing
         Try
             Dim locCommand As SqlCommand
-            Dim locReader As SqlDataReader
 
             Dim query01 As String = <![CDATA[
     (SELECT g1.GrdNummer, CONVERT(VARCHAR(8000), g1.GrdInhalt) as inhalt, g1.typ 
@@ -421,7 +422,7 @@ END
                         mt.Key = CStr(locReader.GetValue(0))
                         Dim sPars As String = CStr(locReader.GetValue(1))
                         Dim alPars() As String = sPars.Split(";"c)
-                        If alPars.Length >= 7 Then
+                        If alPars.Length >= 9 Then
                             mt.Aktiv = Integer.Parse(alPars(0))
                             mt.BenutzerID = alPars(1)
                             mt.ErinnerungsArt = Integer.Parse(alPars(2))
@@ -527,12 +528,13 @@ END
                 End While
 
             End If
-            ' The caller runs more commands on this connection, and SqlClient allows only one open
-            ' reader per connection unless MARS is enabled.
-            locReader.Close()
 
         Catch ex As Exception
             clsEventLogger.logEvent(ex, "Problem beim Lesen der Benutzereinstellungen aus den Grunddaten (aktive Aktivitätenmeldungen).", ProgName)
+        Finally
+            ' The caller runs more commands on this connection, and SqlClient allows only one open
+            ' reader per connection unless MARS is enabled; so the reader is closed after an error too.
+            If locReader IsNot Nothing Then locReader.Close()
         End Try
         Return Liste
     End Function
@@ -1001,7 +1003,7 @@ END
         query01.Append($"SELECT DISTINCT wflowAktivitaeten.AktivitaetenId, wflowArten.Art, wflowAktivitaeten.Status, wflowAktivitaeten.Betreff, wflowAktivitaeten.DatumErfasst, wflowAktivitaeten.UserErfasst, wflowAktivitaeten.DatumAenderung, wflowAktivitaeten.UserAenderung, wflowAktivitaeten.DatumWiedervorlage, wflowAktivitaeten.Eigentuemer, wflowAktivitaeten.Art As ArtId, wflowAktivitaeten.AdrNrGes, adrAdressen.Name, adrAdressen.Strasse, adrOrte.PLZ, adrOrte.Ort, wflowPrioritaeten.Prioritaet,wflowAktivitaeten.AktiveRueckmeldungArt,wflowAktivitaeten.AktiveRueckmeldungUser,wflowAktivitaeten.DatumErledigt, Max(wflowInfos.InfoID) as infoID, 0 as UserID FROM wflowPrioritaeten INNER JOIN wflowAktivitaeten ON wflowPrioritaeten.PrioritaetenId = wflowAktivitaeten.Prioritaet  LEFT OUTER JOIN wflowErinnert on wflowAktivitaeten.AktivitaetenId = wflowErinnert.AktivitaetenId And wflowErinnert.UserID = 0 And wFlowErinnert.DatumWiedervorlage = wflowAktivitaeten.DatumWiedervorlage  INNER JOIN wflowArten ON wflowAktivitaeten.Art = wflowArten.ArtId  LEFT OUTER JOIN adrOrte  INNER JOIN adrAdressen ON adrOrte.OrtID = adrAdressen.Ort ON wflowAktivitaeten.AdrNrGes = adrAdressen.AdrNrGes  Left outer join wflowInfos on wflowInfos.AktivitaetenId = wflowAktivitaeten.AktivitaetenId WHERE (wflowErinnert.ID Is null) And (wflowAktivitaeten.Eigentuemer = @BenutzerID) AND (wflowAktivitaeten.Status < 210) AND (wflowAktivitaeten.DatumWiedervorlage < CURRENT_TIMESTAMP and wflowAktivitaeten.DatumWiedervorlage >= {NowDateString})  Group by wflowAktivitaeten.DatumWiedervorlage,wflowAktivitaeten.AktivitaetenId, wflowArten.Art, wflowAktivitaeten.Status,wflowAktivitaeten.Betreff, wflowAktivitaeten.DatumErfasst, wflowAktivitaeten.UserErfasst,wflowAktivitaeten.DatumAenderung, wflowAktivitaeten.UserAenderung,wflowAktivitaeten.Eigentuemer,wflowAktivitaeten.Art, wflowAktivitaeten.AdrNrGes, adrAdressen.Name,adrAdressen.Strasse, adrOrte.PLZ, adrOrte.Ort,wflowPrioritaeten.Prioritaet, wflowAktivitaeten.AktiveRueckmeldungArt,wflowAktivitaeten.AktiveRueckmeldungUser, wflowAktivitaeten.DatumErledigt ")
 
         '- Zusätlich die Anteilsaktivitäten Einschließen.
-        query01.Append($" UNION SELECT wflowAktivitaeten.AktivitaetenId, wflowArten.Art, wflowAktivitaeten.Status, wflowAktivitaeten.Betreff, wflowAktivitaeten.DatumErfasst, wflowAktivitaeten.UserErfasst, wflowAktivitaeten.DatumAenderung, wflowAktivitaeten.UserAenderung, wflowAktivitaeten.DatumWiedervorlage, wflowAktivitaeten.Eigentuemer, wflowAktivitaeten.Art As ArtId, wflowAktivitaeten.AdrNrGes, adrAdressen.Name, adrAdressen.Strasse, adrOrte.PLZ, adrOrte.Ort, wflowPrioritaeten.Prioritaet,wflowAktivitaeten.AktiveRueckmeldungArt,wflowAktivitaeten.AktiveRueckmeldungUser,wflowAktivitaeten.DatumErledigt  ,Max(wflowInfos.InfoID) as infoID,  wflowUsers.UserID FROM wflowUsers  INNER JOIN wflowAktivitaeten on wflowUsers.AktivitaetenId = wflowAktivitaeten.AktivitaetenId  INNER JOIN wflowArten ON wflowAktivitaeten.Art = wflowArten.ArtId   INNER JOIN wflowPrioritaeten ON wflowAktivitaeten.Prioritaet = wflowPrioritaeten.PrioritaetenId  LEFT OUTER JOIN adrOrte INNER JOIN adrAdressen ON adrOrte.OrtID = adrAdressen.Ort ON wflowAktivitaeten.AdrNrGes = adrAdressen.AdrNrGes  Left outer join wflowInfos on wflowInfos.AktivitaetenId = wflowAktivitaeten.AktivitaetenId  LEFT OUTER JOIN wflowErinnert on wflowAktivitaeten.AktivitaetenId = wflowErinnert.AktivitaetenId And  wflowUsers.UserId =wflowErinnert.UserID And wflowUsers.DatumWiedervorlage = wflowErinnert.DatumWiedervorlage   WHERE (wflowErinnert.ID Is null) And  (wflowUsers.BenutzerID = @BenutzerID) AND (wflowUsers.OK = 0) AND (wflowUsers.DatumWiedervorlage < CURRENT_TIMESTAMP and wflowUsers.DatumWiedervorlage >= {NowDateString})  Group by wflowAktivitaeten.AktivitaetenId, wflowArten.Art, wflowAktivitaeten.Status,wflowAktivitaeten.Betreff, wflowAktivitaeten.DatumErfasst, wflowAktivitaeten.UserErfasst,wflowAktivitaeten.DatumAenderung, wflowAktivitaeten.UserAenderung,wflowAktivitaeten.DatumWiedervorlage, wflowAktivitaeten.Eigentuemer,wflowAktivitaeten.Art, wflowAktivitaeten.AdrNrGes, adrAdressen.Name,adrAdressen.Strasse, adrOrte.PLZ, adrOrte.Ort,wflowPrioritaeten.Prioritaet, wflowAktivitaeten.AktiveRueckmeldungArt,wflowAktivitaeten.AktiveRueckmeldungUser, wflowAktivitaeten.DatumErledigt, wflowUsers.UserId ")
+        query01.Append($" UNION SELECT wflowAktivitaeten.AktivitaetenId, wflowArten.Art, wflowAktivitaeten.Status, wflowAktivitaeten.Betreff, wflowAktivitaeten.DatumErfasst, wflowAktivitaeten.UserErfasst, wflowAktivitaeten.DatumAenderung, wflowAktivitaeten.UserAenderung, wflowUsers.DatumWiedervorlage, wflowAktivitaeten.Eigentuemer, wflowAktivitaeten.Art As ArtId, wflowAktivitaeten.AdrNrGes, adrAdressen.Name, adrAdressen.Strasse, adrOrte.PLZ, adrOrte.Ort, wflowPrioritaeten.Prioritaet,wflowAktivitaeten.AktiveRueckmeldungArt,wflowAktivitaeten.AktiveRueckmeldungUser,wflowAktivitaeten.DatumErledigt  ,Max(wflowInfos.InfoID) as infoID,  wflowUsers.UserID FROM wflowUsers  INNER JOIN wflowAktivitaeten on wflowUsers.AktivitaetenId = wflowAktivitaeten.AktivitaetenId  INNER JOIN wflowArten ON wflowAktivitaeten.Art = wflowArten.ArtId   INNER JOIN wflowPrioritaeten ON wflowAktivitaeten.Prioritaet = wflowPrioritaeten.PrioritaetenId  LEFT OUTER JOIN adrOrte INNER JOIN adrAdressen ON adrOrte.OrtID = adrAdressen.Ort ON wflowAktivitaeten.AdrNrGes = adrAdressen.AdrNrGes  Left outer join wflowInfos on wflowInfos.AktivitaetenId = wflowAktivitaeten.AktivitaetenId  LEFT OUTER JOIN wflowErinnert on wflowAktivitaeten.AktivitaetenId = wflowErinnert.AktivitaetenId And  wflowUsers.UserId =wflowErinnert.UserID And wflowUsers.DatumWiedervorlage = wflowErinnert.DatumWiedervorlage   WHERE (wflowErinnert.ID Is null) And  (wflowUsers.BenutzerID = @BenutzerID) AND (wflowUsers.OK = 0) AND (wflowUsers.DatumWiedervorlage < CURRENT_TIMESTAMP and wflowUsers.DatumWiedervorlage >= {NowDateString})  Group by wflowAktivitaeten.AktivitaetenId, wflowArten.Art, wflowAktivitaeten.Status,wflowAktivitaeten.Betreff, wflowAktivitaeten.DatumErfasst, wflowAktivitaeten.UserErfasst,wflowAktivitaeten.DatumAenderung, wflowAktivitaeten.UserAenderung,wflowUsers.DatumWiedervorlage, wflowAktivitaeten.Eigentuemer,wflowAktivitaeten.Art, wflowAktivitaeten.AdrNrGes, adrAdressen.Name,adrAdressen.Strasse, adrOrte.PLZ, adrOrte.Ort,wflowPrioritaeten.Prioritaet, wflowAktivitaeten.AktiveRueckmeldungArt,wflowAktivitaeten.AktiveRueckmeldungUser, wflowAktivitaeten.DatumErledigt, wflowUsers.UserId ")
 
     End Sub
 

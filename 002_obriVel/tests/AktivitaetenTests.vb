@@ -82,7 +82,19 @@ Public Class AktivitaetenTests
         Assert.AreEqual("eMail: " & adresse, Erinnert(2, 7))
 
         d.starteErinnerungslaufProBenutzerID()
-        Assert.AreEqual(1, MailsAn(adresse).Where(Function(m) Not m.Contains("Zur Info")).Count(), "die eigene Aktivität nicht noch einmal")
+        Assert.AreEqual(2, MailsAn(adresse).Count, "der zweite Lauf sendet nichts")
+    End Sub
+
+    <Test>
+    Public Sub Lauf_ZweiEinstellungenEinesBenutzers_MeldetEinmal()
+        Dim adresse As String = "zwei" & Guid.NewGuid().ToString("N") & "@example.org"
+        Leeren("ICRemindAktMA", "1;MA;2;" & adresse & ";00:00;23:59;0;0;;1;;1", "ICRemindAktMA2", "1;MA;2;" & adresse & ";00:00;23:59;0;0;;1;;1")
+        Aktivitaet(1, "MA", "XX", 1, 1, 30)
+        Dim d As clsSrvAktivitaetenMeldungen = Dienst()
+
+        d.starteErinnerungslauf()
+        d.starteErinnerungslauf()
+        Assert.AreEqual(1, MailsAn(adresse).Count, "der zweite Lauf sendet nichts")
     End Sub
 
     <Test>
