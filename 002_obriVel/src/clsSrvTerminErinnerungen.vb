@@ -442,6 +442,12 @@ Public Class clsSrvTerminErinnerungen
                                     Else
                                         sTerminText = sTerminText.Replace("{" & Me.sPlatzhalter(Platzhalter.Ort) & "}", "")
                                     End If
+                                Else
+                                    sTerminText = sTerminText.Replace("{" & Me.sPlatzhalter(Platzhalter.Kundenname) & "}", "")
+                                    sTerminText = sTerminText.Replace("{" & Me.sPlatzhalter(Platzhalter.Briefanrede) & "}", "")
+                                    sTerminText = sTerminText.Replace("{" & Me.sPlatzhalter(Platzhalter.Strasse) & "}", "")
+                                    sTerminText = sTerminText.Replace("{" & Me.sPlatzhalter(Platzhalter.Plz) & "}", "")
+                                    sTerminText = sTerminText.Replace("{" & Me.sPlatzhalter(Platzhalter.Ort) & "}", "")
                                 End If
                                 myreader2.Close()
                             Else
@@ -624,6 +630,7 @@ Public Class clsSrvTerminErinnerungen
                 Dim sMailPasswort As String = ""
                 If portalAccount = "" Then
                     Call clsEventLogger.logEvent("Es wäre eine SMS-Erinnerung gesendet worden, jedoch ist kein Account für das ALVEDOR-Webportal im InfoCenter hinterlegt. Bitte holen Sie dies nach (im Register 'Einstellungen').", ProgName)
+                    Exit Select
                 Else
                     ' The account is stored as "address,password" or "address;password". With
                     ' fewer than two parts, accountparts(1) throws; the error is logged and no SMS

@@ -37,7 +37,7 @@ Public Class cls_SettingsManager
         Dim bolReturn As Boolean = True
         Dim strPFADConfig As String
         Dim mySettingsReader As XmlSerializer
-        Dim myReader As Stream
+        Dim myReader As Stream = Nothing
         Dim myobjectSetting As cls_Settings
 
         strPFADConfig = AppDomain.CurrentDomain.BaseDirectory & "RemindEinstellungen.xml"
@@ -47,6 +47,8 @@ Public Class cls_SettingsManager
             myobjectSetting = CType(mySettingsReader.Deserialize(myReader), cls_Settings)
             myReader.Close()
         Catch
+            ' A file that is not valid XML is released, so it can be saved again.
+            If myReader IsNot Nothing Then myReader.Close()
             myobjectSetting = Nothing
         End Try
         Return myobjectSetting

@@ -20,6 +20,8 @@ Public Class TerminTests
         Sql("INSERT INTO MontStrgPers (fkTerminID, PersNr, PersArt) VALUES (1, 'TA', 0)")
         Termin(2, von, "0171 / 555-66")
         Sql("INSERT INTO MontStrgPers (fkTerminID, PersNr, PersArt) VALUES (2, '12', 1)")
+        Termin(3, von, "0171 / 777-88")
+        Sql("UPDATE MontStrgTermine SET Adresse = 'K9' WHERE TerminID = 3")
         Dim settings As cls_Settings = MailSettings()
         settings.Erinnerungstext = "Am {Datum_Beginn} um {Uhrzeit_Beginn}: {Betreff}, Auftrag {Auftragsnummer}, Monteur {Monteurname}, {Briefanrede} {Kundenname}, Fixtermin {Fixtermin_Ja}"
         Dim mailsVorher As Integer = MailsAn("ta@example.org").Count
@@ -29,15 +31,17 @@ Public Class TerminTests
 
         Dim protokoll As String = Protokolliert(AddressOf dienst.starteErinnerungslauf)
         Assert.AreEqual(mailsVorher + 2, MailsAn("ta@example.org").Count, "per Benutzer-ID und per Personalnummer")
-        Assert.AreEqual(smsVorher + 1, SmsZeilen().Length)
+        Dim sms As String() = SmsZeilen().Skip(smsVorher).ToArray()
+        Assert.AreEqual(2, sms.Length)
         Assert.AreEqual("004917155566" & vbTab & "Termin" & vbTab & "T-Admin" & vbTab & "Am " & von.ToShortDateString() & " um " & von.ToShortTimeString() &
-                        ": Wartung 2, Auftrag A-4711, Monteur Toni Amsel, Sehr geehrte Damen und Herren Muster GmbH, Fixtermin Ja", SmsZeilen().Last())
+                        ": Wartung 2, Auftrag A-4711, Monteur Toni Amsel, Sehr geehrte Damen und Herren Muster GmbH, Fixtermin Ja", sms.Single(Function(z) z.Contains("Wartung 2")))
+        StringAssert.EndsWith("Wartung 3, Auftrag A-4711, Monteur ,  , Fixtermin Ja", sms.Single(Function(z) z.Contains("Wartung 3")), "Adresse nicht gefunden")
         Assert.AreEqual("Ja", Sql("SELECT KundenTerminErinnerungErfolgreichVersendet FROM MontStrgTermine WHERE TerminID = 2"))
         Assert.AreEqual(DBNull.Value, Sql("SELECT KundenTerminErinnerungErfolgreichVersendet FROM MontStrgTermine WHERE TerminID = 1"), "ohne Handynummer")
         StringAssert.Contains("Keine Handynummer angegeben", protokoll)
 
         dienst.starteErinnerungslauf()
         Assert.AreEqual(mailsVorher + 2, MailsAn("ta@example.org").Count, "der überlappende Lauf sendet nicht noch einmal")
-        Assert.AreEqual(smsVorher + 1, SmsZeilen().Length)
+        Assert.AreEqual(smsVorher + 2, SmsZeilen().Length)
     End Sub
 End Class
