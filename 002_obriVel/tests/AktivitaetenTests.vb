@@ -53,9 +53,10 @@ Public Class AktivitaetenTests
     End Sub
 
     <Test>
-    Public Sub Lauf_WiedervorlageMitMillisekunden_MeldetEinmal()
+    Public Sub Lauf_WiedervorlageMitMillisekundenUndZweiEinstellungen_MeldetEinmal()
         Dim adresse As String = "ms" & Guid.NewGuid().ToString("N") & "@example.org"
-        Leeren("ICRemindAktMA", "1;MA;2;" & adresse & ";00:00;23:59;0;0;;1;;1")
+        ' A second entry of the same user ends reading the settings with an error.
+        Leeren("ICRemindAktMA", "1;MA;2;" & adresse & ";00:00;23:59;0;0;;1;;1", "ICRemindAktMA2", "1;MA;2;" & adresse & ";00:00;23:59;0;0;;1;;1")
         Aktivitaet(1, "MA", "XX", 1, 1, 0)
         Sql("UPDATE wflowAktivitaeten SET DatumWiedervorlage = @p0 WHERE AktivitaetenId = 1", VorMinuten(2).AddMilliseconds(500))
         Dim d As clsSrvAktivitaetenMeldungen = Dienst()
@@ -83,18 +84,6 @@ Public Class AktivitaetenTests
 
         d.starteErinnerungslaufProBenutzerID()
         Assert.AreEqual(2, MailsAn(adresse).Count, "der zweite Lauf sendet nichts")
-    End Sub
-
-    <Test>
-    Public Sub Lauf_ZweiEinstellungenEinesBenutzers_MeldetEinmal()
-        Dim adresse As String = "zwei" & Guid.NewGuid().ToString("N") & "@example.org"
-        Leeren("ICRemindAktMA", "1;MA;2;" & adresse & ";00:00;23:59;0;0;;1;;1", "ICRemindAktMA2", "1;MA;2;" & adresse & ";00:00;23:59;0;0;;1;;1")
-        Aktivitaet(1, "MA", "XX", 1, 1, 30)
-        Dim d As clsSrvAktivitaetenMeldungen = Dienst()
-
-        d.starteErinnerungslauf()
-        d.starteErinnerungslauf()
-        Assert.AreEqual(1, MailsAn(adresse).Count, "der zweite Lauf sendet nichts")
     End Sub
 
     <Test>
