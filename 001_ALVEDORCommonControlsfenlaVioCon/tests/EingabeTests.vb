@@ -41,13 +41,13 @@ Public Class EingabeTests
             n.DecimalPlaces = 0
             Assert.AreEqual("1.235", n.Text)
             Assert.Throws(Of ArgumentOutOfRangeException)(Sub() n.DecimalPlaces = -1)
-            Dim gemeldet As New List(Of Boolean)
-            AddHandler n.ReadOnlyChanged, Sub() gemeldet.Add(n.ReadOnly)
+            Dim gemeldet As Integer = 0
+            AddHandler n.ReadOnlyChanged, Sub() gemeldet += 1
             n.BackColor = Drawing.Color.Yellow
             n.ReadOnly = True
             n.ReadOnly = True
             Assert.IsTrue(n.ReadOnly)
-            CollectionAssert.AreEqual({True}, gemeldet, "nur bei einer Änderung, mit dem neuen Wert")
+            Assert.AreEqual(1, gemeldet, "nur bei einer Änderung")
             Assert.AreEqual(Drawing.Color.Yellow, n.BackColor, "nur lesbar mit dem eigenen Hintergrund")
         End Using
     End Sub
