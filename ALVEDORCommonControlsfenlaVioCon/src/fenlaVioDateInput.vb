@@ -146,7 +146,7 @@ Public Class fenlaVioDateInput
 		Return C1dtDateInput.Text
 	End Function
 
-	Private Sub fenlaVioNumericInput_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+	Private Sub fenlaVioDateInput_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 		If Not m_bAllowNullValue Then
 			If e.KeyCode = Windows.Forms.Keys.Delete Then
 				e.Handled = True
