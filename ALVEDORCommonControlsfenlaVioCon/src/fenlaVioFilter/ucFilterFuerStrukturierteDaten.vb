@@ -129,9 +129,9 @@ Public Class ucFilterFuerStrukturierteDaten
         End If
         ' ersten Eintrag markieren, wenn in der Datenbank kein Eintrag vorhanden ist
         ' alle Einträge markieren
-        Dim iCol As Int32 = 1
+        Dim iRow As Int32 = 1
         For Each Wert As String In _Werte
-            Dim iWert As Int32 = 2
+            Dim iWertCol As Int32 = 2
             Dim sWert As String = Wert
             Select Case tFilterdialog
                 Case BasicsFA.Controls.fenlaVioControls.FilterAttribute.FilterDialogType.StrukturierteDaten
@@ -141,29 +141,29 @@ Public Class ucFilterFuerStrukturierteDaten
                     ' so both must be sorted ascending by the same normalized text. For example,
                     ' values "Apfel","Öl" against rows "Apfel","Birne","Öl" match rows 1 and 3
                     ' ("OEL").
-                    While iCol < C1FlexGrid1.Rows.Count AndAlso _
-                        C1FlexGrid1.Rows.Item(iCol)(iWert).ToString.ToUpper.Replace("Ä", "AE").Replace("Ö", "OE").Replace("Ü", "UE").Replace("ß", "SS") < sWert
-                        iCol += 1
+                    While iRow < C1FlexGrid1.Rows.Count AndAlso _
+                        C1FlexGrid1.Rows.Item(iRow)(iWertCol).ToString.ToUpper.Replace("Ä", "AE").Replace("Ö", "OE").Replace("Ü", "UE").Replace("ß", "SS") < sWert
+                        iRow += 1
                     End While
                 Case BasicsFA.Controls.fenlaVioControls.FilterAttribute.FilterDialogType.LookUp
-                    iWert = 3
+                    iWertCol = 3
                     ' Same forward scan on the key in column 3. Values and keys must convert with
                     ' CDbl and be sorted ascending.
-                    While iCol < C1FlexGrid1.Rows.Count AndAlso CDbl(C1FlexGrid1.Rows.Item(iCol)(iWert)) < CDbl(Wert)
-                        iCol += 1
+                    While iRow < C1FlexGrid1.Rows.Count AndAlso CDbl(C1FlexGrid1.Rows.Item(iRow)(iWertCol)) < CDbl(Wert)
+                        iRow += 1
                     End While
                 Case BasicsFA.Controls.fenlaVioControls.FilterAttribute.FilterDialogType.StrukturierteDatenMitJoinFeld
                     ' erster Schritt: Suche beenden, wenn der Wert erkannt ist oder wenn das Ende
                     '   des Gridss erreicht ist
-                    iCol = 1
+                    iRow = 1
                     ' This type restarts at row 1 for every value, so no sort order is needed.
                     ' Matching on column 3 ignores case.
-                    While iCol < C1FlexGrid1.Rows.Count AndAlso C1FlexGrid1.Rows.Item(iCol)(3).ToString.ToUpper <> sWert.ToUpper
-                        iCol += 1
+                    While iRow < C1FlexGrid1.Rows.Count AndAlso C1FlexGrid1.Rows.Item(iRow)(3).ToString.ToUpper <> sWert.ToUpper
+                        iRow += 1
                     End While
                     ' zweiter Schritt: wenn nicht am Ende des Grid, Wert markieren
-                    If iCol < C1FlexGrid1.Rows.Count Then
-                        C1FlexGrid1.Rows.Item(iCol)(1) = True
+                    If iRow < C1FlexGrid1.Rows.Count Then
+                        C1FlexGrid1.Rows.Item(iRow)(1) = True
                         iRowSelected += 1
                     End If
             End Select
@@ -172,10 +172,10 @@ Public Class ucFilterFuerStrukturierteDaten
             If tFilterdialog <> BasicsFA.Controls.fenlaVioControls.FilterAttribute.FilterDialogType.StrukturierteDatenMitJoinFeld Then
                 ' The cursor passed the last row, so every remaining value is larger and none can
                 ' match.
-                If iCol = C1FlexGrid1.Rows.Count Then
+                If iRow = C1FlexGrid1.Rows.Count Then
                     Exit For
-                ElseIf C1FlexGrid1.Rows.Item(iCol)(iWert).ToString.ToUpper.Replace("Ä", "AE").Replace("Ö", "OE").Replace("Ü", "UE").Replace("ß", "SS") = sWert Then
-                    C1FlexGrid1.Rows(iCol)(1) = True
+                ElseIf C1FlexGrid1.Rows.Item(iRow)(iWertCol).ToString.ToUpper.Replace("Ä", "AE").Replace("Ö", "OE").Replace("Ü", "UE").Replace("ß", "SS") = sWert Then
+                    C1FlexGrid1.Rows(iRow)(1) = True
                     iRowSelected += 1
                 End If
             End If
@@ -249,7 +249,7 @@ Public Class ucFilterFuerStrukturierteDaten
     ''' and unchecked. For example, "mü" keeps "Müller". Matching ignores case but does not expand
     ''' umlauts.
     ''' </summary>
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFilter.TextChanged
+    Private Sub txtFilter_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFilter.TextChanged
         Try
             ' Performancesteigerung beim Ausblenden der Zeilen
             Dim bGefunden As Boolean = False
