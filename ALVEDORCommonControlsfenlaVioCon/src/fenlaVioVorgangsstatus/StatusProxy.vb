@@ -406,8 +406,6 @@ Namespace fenlaVioVorgangsstatus
         ''' top-level Nummer is dropped without notice.
         ''' </summary>
         Private Sub ErmittleBenutzerStatusAusProjekt(listeStatus As List(Of Auftragsstatus))
-            Dim listeBenutzerStatus As List(Of Auftragsstatus) = New List(Of Auftragsstatus)
-
             Dim db As Basics.fenlaVioDbConn.clsConnDB = New Basics.fenlaVioDbConn.clsConnDB
             Dim rs As Basics.fenlaVioDbConn.clsConnRS = New Basics.fenlaVioDbConn.clsConnRS
 
@@ -466,8 +464,6 @@ Namespace fenlaVioVorgangsstatus
         ''' against the top-level Nummer in the same way, and failures are handled the same way.
         ''' </summary>
         Private Sub ErmittleBenutzerStatusAusRegie(listeStatus As List(Of Auftragsstatus))
-            Dim listeBenutzerStatus As List(Of Auftragsstatus) = New List(Of Auftragsstatus)
-
             Dim db As Basics.fenlaVioDbConn.clsConnDB = New Basics.fenlaVioDbConn.clsConnDB
             Dim rs As Basics.fenlaVioDbConn.clsConnRS = New Basics.fenlaVioDbConn.clsConnRS
 
@@ -479,8 +475,8 @@ Namespace fenlaVioVorgangsstatus
 
                 rs.MoveFirst()
                 While Not rs.EOF
-                    Dim projStatus As New Auftragsstatus
-                    With projStatus
+                    Dim regieStatus As New Auftragsstatus
+                    With regieStatus
                         .Benutzerdefiniert = True
                         .Bezeichnung = rs.Field("RegiestatusText")
                         .Nummer = rs.Field("ID")
@@ -503,7 +499,7 @@ Namespace fenlaVioVorgangsstatus
                     End With
 
                     For Each status In listeStatus
-                        If status.Nummer = projStatus.NummerOriginal Then status.AddSubStatus(projStatus)
+                        If status.Nummer = regieStatus.NummerOriginal Then status.AddSubStatus(regieStatus)
                     Next
 
                     rs.MoveNext()
