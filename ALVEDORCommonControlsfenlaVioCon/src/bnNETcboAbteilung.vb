@@ -142,11 +142,8 @@ Public Class bnNETcboAbteilung
 
 	Private Sub bnNETcboAbteilung_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
 		Dim iIndex As Integer
-		Dim lDiff As Long
 
 		If Char.IsDigit(e.KeyChar) = True Then
-			lDiff = DateDiff(DateInterval.Second, Now, _InputDate)
-			Debug.WriteLine(lDiff.ToString)
 			' Digits typed within about a second extend the number being searched for. A longer
 			' pause starts a new search with this digit.
 			If DateDiff(DateInterval.Second, _InputDate, Now) > 1 Then
