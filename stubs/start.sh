@@ -10,7 +10,7 @@ cd "$(dirname "$0")/.."
 pg_ctlcluster 15 main start 2>/dev/null || pg_ctlcluster 15 main status > /dev/null || exit 1
 runuser -u postgres -- psql -qtAc "SELECT 1 FROM pg_roles WHERE rolname = 'obrivel'" | grep -q 1 ||
     runuser -u postgres -- psql -qc "CREATE ROLE obrivel LOGIN PASSWORD 'obrivel'" -c "CREATE DATABASE obrivel OWNER obrivel"
-PGPASSWORD=obrivel PGOPTIONS="-c client_min_messages=warning" psql -q -h 127.0.0.1 -U obrivel -d obrivel -f 002_obriVel/src/schema.sql || exit 1
+PGPASSWORD=obrivel PGOPTIONS="-c client_min_messages=warning" psql -q -h 127.0.0.1 -U obrivel -d obrivel -f obriVel/src/schema.sql || exit 1
 start() { # $1 = port, $2 = log name, $3… = the command
     (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null && return 0
     nohup "${@:3}" > "/tmp/$2.log" 2>&1 &

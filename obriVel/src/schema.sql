@@ -1,6 +1,6 @@
 -- The tables that obriVel reads, in their plainest form (PostgreSQL, behind the SQL Server
 -- stand-in). wflowErinnert is made by clsSrvAktivitaetenMeldungen.createTable.
--- Apply: psql -h 127.0.0.1 -U obrivel -d obrivel -f 002_obriVel/src/schema.sql
+-- Apply: psql -h 127.0.0.1 -U obrivel -d obrivel -f obriVel/src/schema.sql
 
 CREATE TABLE IF NOT EXISTS GrdFelde (GrdNummer varchar(50) NOT NULL, GrdInhalt text, Typ varchar(50));
 

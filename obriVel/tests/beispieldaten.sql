@@ -1,7 +1,7 @@
 -- Example data for obriVel's reminders (PostgreSQL, behind the SQL Server stand-in): two users with
 -- settings (AB by e-mail, CD by SMS), one without (EF), due activities and appointments.
 -- Dates are relative to now. Apply after stubs/start.sh:
---   PGPASSWORD=obrivel psql -h 127.0.0.1 -U obrivel -d obrivel -f 002_obriVel/tests/beispieldaten.sql
+--   PGPASSWORD=obrivel psql -h 127.0.0.1 -U obrivel -d obrivel -f obriVel/tests/beispieldaten.sql
 DELETE FROM GrdFelde WHERE GrdNummer LIKE 'ICRemind%' OR GrdNummer IN ('WebPortalAccount', 'WFLOWAutoSys');
 INSERT INTO GrdFelde (GrdNummer, GrdInhalt) VALUES
     ('WebPortalAccount', 'kunde,geheim'), ('WFLOWAutoSys', 'True'),
