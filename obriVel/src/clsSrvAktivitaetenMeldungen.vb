@@ -547,7 +547,7 @@ END
             Dim AktuelleVorlage As New Dictionary(Of Long, List(Of Aktivität))
             Dim DicAktivitaetenMeldungen As Dictionary(Of String, AktivitaetenMeldung) = Nothing
             Dim aktuelleUserID As String = ""
-            Dim aktuellesAktivitmen As AktivitaetenMeldung = Nothing
+            Dim aktuelleAktivitaetenMeldung As AktivitaetenMeldung = Nothing
 
 
             Dim sbQuery01 As New Text.StringBuilder
@@ -575,12 +575,12 @@ END
                     Dim aktuelleAktivität As Aktivität = Item.Value(0)
 
                     'Zu erinnernden User substituieren:
-                    If aktuellesAktivitmen Is Nothing OrElse aktuelleUserID <> aktuelleAktivität.BenutzerID Then
+                    If aktuelleAktivitaetenMeldung Is Nothing OrElse aktuelleUserID <> aktuelleAktivität.BenutzerID Then
                         ' DicAktivitaetenMeldungen is Nothing only when AktuelleVorlage is empty,
                         ' and then this loop does not run. Owner rows look up the owner, info rows
                         ' the informed user.
                         If DicAktivitaetenMeldungen.ContainsKey(aktuelleAktivität.BenutzerID) Then
-                            aktuellesAktivitmen = DicAktivitaetenMeldungen(aktuelleAktivität.BenutzerID)
+                            aktuelleAktivitaetenMeldung = DicAktivitaetenMeldungen(aktuelleAktivität.BenutzerID)
                             aktuelleUserID = aktuelleAktivität.BenutzerID
                         Else
                             aktuelleAktivität.ReasonWhyNotSend = Aktivität.enumReasonWhyNotSend.BenutzerOderEigentuemerNichtInGrunddaten
@@ -590,12 +590,12 @@ END
                             ' With mitEMailSMS False the settings argument is not read, so passing
                             ' the previous user's settings or Nothing here does not change the
                             ' row.
-                            insertErinnert(locConnection, aktuellesAktivitmen, Item.Value, False)
+                            insertErinnert(locConnection, aktuelleAktivitaetenMeldung, Item.Value, False)
                             Continue For
                         End If
                     End If
 
-                    SollErinneretWerden(aktuellesAktivitmen, aktuelleAktivität)
+                    SollErinneretWerden(aktuelleAktivitaetenMeldung, aktuelleAktivität)
 
                     'Step 6 Senden einer Meldung und beim Erfolg
                     If aktuelleAktivität.ReasonWhyNotSend = Aktivität.enumReasonWhyNotSend.notset Then
@@ -603,7 +603,7 @@ END
                         ' on every later run as long as its follow-up date stays after midnight of
                         ' the previous day. A successful send writes the rows inside
                         ' sendeAktivitaetenMeldung.
-                        If sendeAktivitaetenMeldung(locConnection, aktuellesAktivitmen, aktuelleAktivität, Item.Value) Then
+                        If sendeAktivitaetenMeldung(locConnection, aktuelleAktivitaetenMeldung, aktuelleAktivität, Item.Value) Then
                             ' => insert in wflowProt
                         Else
                             ' => sonst nix
@@ -613,7 +613,7 @@ END
                         ' combination of activity, user and follow-up date is judged only once.
                         ' Moving the follow-up date makes the activity eligible again, because the
                         ' join also compares DatumWiedervorlage.
-                        insertErinnert(locConnection, aktuellesAktivitmen, Item.Value, False)
+                        insertErinnert(locConnection, aktuelleAktivitaetenMeldung, Item.Value, False)
                     End If
 
                 Next
