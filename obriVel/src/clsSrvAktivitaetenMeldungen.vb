@@ -198,7 +198,6 @@ END
         ' Any exception is logged, and the settings read up to that point are returned. A
         ' malformed entry therefore hides every entry after it in read order.
         Dim Liste As New List(Of AktivitaetenMeldung)
-        Dim returnthis As Boolean = True
         Try
             Dim locConnection As New SqlConnection(SQLConnectionString)
             Dim locCommand As SqlCommand
@@ -388,7 +387,6 @@ END
     ''' </summary>
     Private Function getDicAktivitaetenMeldungen(locConnection As SqlConnection) As Dictionary(Of String, AktivitaetenMeldung)
         Dim Liste As New Dictionary(Of String, AktivitaetenMeldung)
-        Dim returnthis As Boolean = True
         Dim locReader As SqlDataReader = Nothing
         Try
             Dim locCommand As SqlCommand
@@ -662,9 +660,6 @@ END
                 For Each kvpAktuelleVorlage As KeyValuePair(Of Integer, List(Of Aktivität)) In AktuelleVorlage.alAktivitäten
                     'Step 2: Uns für jede Aktuelle AKtivität die auslösende Aktivität aus der aktuellen Vorlage sichern
                     Dim aktuelleAktivität As Aktivität = kvpAktuelleVorlage.Value(0)
-
-                    'SkipBecauseAktivityAlreadySent ist irrelevant nach der letzten umbauaktion
-                    Dim SkipBecauseAktivityAlreadySent As Boolean = False
 
 
                     SollErinneretWerden(myAktivitaetenMeldung, aktuelleAktivität)
