@@ -105,7 +105,6 @@ Public Class Aktivität
             ' failed load, or a setter call with an empty list therefore makes every Get query the
             ' database again.
             If _InfoEinträge.Count = 0 Then
-                Dim connIsOpen As Boolean = True
                 Try
                     Dim SQLConn As New SqlClient.SqlConnection(SQLConnectionString)
                     ' AktivitaetenId is an Int32, so the concatenated text is only a number. The
@@ -146,7 +145,6 @@ Public Class Aktivität
         Get
             ' With no AdrNrGes the empty list is returned without a query.
             If _Kontakte.Count = 0 And Not String.IsNullOrEmpty(AdrNrGes) Then
-                Dim connIsOpen As Boolean = True
                 Try
                     Dim SQLConn As New SqlClient.SqlConnection(SQLConnectionString)
                     ' Finds contacts referenced from any of the address slots Kontakt1, Kontakt2
