@@ -67,8 +67,6 @@ Public Class clsSrvTerminErinnerungen
     End Sub
 
     Private Function getTerminerinnerungen() As ArrayList
-        Dim bGoon As Boolean = True
-
         Dim KorrBenutzerDic As New Dictionary(Of String, Integer)
         KorrBenutzerDic = getKorrBenutzerDic()
 
@@ -187,8 +185,6 @@ Public Class clsSrvTerminErinnerungen
     ''' database error the map holds only the rows read before it.
     ''' </summary>
     Private Function getKorrBenutzerDic() As Dictionary(Of String, Integer)
-        Dim bGoon As Boolean = True
-
         Dim KorrBenutzerDic As New Dictionary(Of String, Integer)
 
         Try
@@ -626,13 +622,13 @@ Public Class clsSrvTerminErinnerungen
         Select Case ErinnerungsArt
             Case 1 ' Als SMS versenden
                 Dim portalAccount As String = clsSrvBasis.getGrunddatenValue("WebPortalAccount")
-                Dim sMailAdresse As String = ""
-                Dim sMailPasswort As String = ""
+                Dim sPortalLogin As String = ""
+                Dim sPortalPasswort As String = ""
                 If portalAccount = "" Then
                     Call clsEventLogger.logEvent("Es wäre eine SMS-Erinnerung gesendet worden, jedoch ist kein Account für das ALVEDOR-Webportal im InfoCenter hinterlegt. Bitte holen Sie dies nach (im Register 'Einstellungen').", ProgName)
                     Exit Select
                 Else
-                    ' The account is stored as "address,password" or "address;password". With
+                    ' The account is stored as "login,password" or "login;password". With
                     ' fewer than two parts, accountparts(1) throws; the error is logged and no SMS
                     ' is sent.
                     Dim accountparts As String() = portalAccount.Split(","c)
@@ -640,8 +636,8 @@ Public Class clsSrvTerminErinnerungen
                         If accountparts.Length = 1 Then
                             accountparts = portalAccount.Split(";"c)
                         End If
-                        sMailAdresse = accountparts(0)
-                        sMailPasswort = accountparts(1)
+                        sPortalLogin = accountparts(0)
+                        sPortalPasswort = accountparts(1)
                     Catch ex As Exception
                         Call clsEventLogger.logEvent(ex, "Hinterlegter Web-Portal Account konnte nicht zerlegt werden.", ProgName)
                         Exit Select
@@ -649,14 +645,14 @@ Public Class clsSrvTerminErinnerungen
                 End If
                 Dim SrvWebserviceSms As Service = New Service()
                 Dim sTerminText As String = oTermin.Termintext
-                Dim sFehlerString As String = ""
-                Dim iEmpfangen As Integer = 0
-                Dim iGebucht As Integer = 0
-                Dim sAnrede As String = ""
-                If SrvWebserviceSms.SendTextSMS(sMailAdresse, sMailPasswort, oTerminerinnerungErinnerungsZiel, "Termin", sTerminText, sFehlerString, iEmpfangen, iGebucht, sAnrede, "", "T-Admin") = True Then
+                Dim sNachrichtenID As String = ""
+                Dim iAnzahlSMS As Integer = 0
+                Dim iLimit As Integer = 0
+                Dim sStatus As String = ""
+                If SrvWebserviceSms.SendTextSMS(sPortalLogin, sPortalPasswort, oTerminerinnerungErinnerungsZiel, "Termin", sTerminText, sNachrichtenID, iAnzahlSMS, iLimit, sStatus, "", "T-Admin") = True Then
                     bDone = True
                 Else
-                    Call clsEventLogger.logEvent("Fehler beim Versand der SMS-Erinnerung: " & sAnrede.ToString, ProgName)
+                    Call clsEventLogger.logEvent("Fehler beim Versand der SMS-Erinnerung: " & sStatus.ToString, ProgName)
                 End If
             Case 2 ' als eMail versenden
                 ' E-mail needs both an SMTP server and an address in the settings. Otherwise the
@@ -690,8 +686,8 @@ Public Class clsSrvTerminErinnerungen
         Select Case oTerminerinnerung.ErinnerungsArt
             Case 1 ' Als SMS versenden
                 Dim portalAccount As String = clsSrvBasis.getGrunddatenValue("WebPortalAccount")
-                Dim sMailAdresse As String = ""
-                Dim sMailPasswort As String = ""
+                Dim sPortalLogin As String = ""
+                Dim sPortalPasswort As String = ""
                 If portalAccount = "" Then
                     Call clsEventLogger.logEvent("Es wäre eine SMS-Erinnerung gesendet worden, jedoch ist kein Account für das ALVEDOR-Webportal im InfoCenter hinterlegt. Bitte holen Sie dies nach (im Register 'Einstellungen').", ProgName)
                     Exit Select
@@ -701,8 +697,8 @@ Public Class clsSrvTerminErinnerungen
                         If accountparts.Length = 1 Then
                             accountparts = portalAccount.Split(";"c)
                         End If
-                        sMailAdresse = accountparts(0)
-                        sMailPasswort = accountparts(1)
+                        sPortalLogin = accountparts(0)
+                        sPortalPasswort = accountparts(1)
                     Catch ex As Exception
                         Call clsEventLogger.logEvent(ex, "Hinterlegter Web-Portal Account konnte nicht zerlegt werden.", ProgName)
                         Exit Select
@@ -712,16 +708,16 @@ Public Class clsSrvTerminErinnerungen
                 ' Staff SMS text is the title followed by start and end with two-digit years, in
                 ' the form "Wartung, Von: dd.MM.yy HH:mm, Bis: dd.MM.yy HH:mm".
                 Dim sTerminText As String = oTermin.Kurzbezeichnung & ", Von: " & oTermin.TerminVon.ToString("dd.MM.yy HH:mm") & ", Bis: " & oTermin.TerminBis.ToString("dd.MM.yy HH:mm")
-                Dim sFehlerString As String = ""
-                Dim iEmpfangen As Integer = 0
-                Dim iGebucht As Integer = 0
-                Dim sAnrede As String = ""
+                Dim sNachrichtenID As String = ""
+                Dim iAnzahlSMS As Integer = 0
+                Dim iLimit As Integer = 0
+                Dim sStatus As String = ""
                 ' Staff messages pass "T-" plus the user ID as the last argument, while customer
                 ' messages pass "T-Admin".
-                If SrvWebserviceSms.SendTextSMS(sMailAdresse, sMailPasswort, oTerminerinnerung.ErinnerungsZiel, "Termin", sTerminText, sFehlerString, iEmpfangen, iGebucht, sAnrede, "", "T-" & oTerminerinnerung.BenutzerID) = True Then
+                If SrvWebserviceSms.SendTextSMS(sPortalLogin, sPortalPasswort, oTerminerinnerung.ErinnerungsZiel, "Termin", sTerminText, sNachrichtenID, iAnzahlSMS, iLimit, sStatus, "", "T-" & oTerminerinnerung.BenutzerID) = True Then
                     bDone = True
                 Else
-                    Call clsEventLogger.logEvent("Fehler beim Versand der SMS-Erinnerung: " & sAnrede.ToString, ProgName)
+                    Call clsEventLogger.logEvent("Fehler beim Versand der SMS-Erinnerung: " & sStatus.ToString, ProgName)
                 End If
             Case 2 ' als eMail versenden
                 If myObjSettings.EmailSMTPServer = "" Or myObjSettings.EmailAdresse = "" Then
