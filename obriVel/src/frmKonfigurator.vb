@@ -66,7 +66,7 @@ Public Class frmKonfigurator
         End Try
     End Sub
 
-    Private Sub ClsFenlaVioButton1_Click(sender As Object, e As EventArgs) Handles btnSpeichern.Click
+    Private Sub btnSpeichern_Click(sender As Object, e As EventArgs) Handles btnSpeichern.Click
         ' The same instance that was loaded is updated and then saved.
         SetSettings(_settings) ' Setting Objekt aktualisieren
         cls_SettingsManager.SaveSettings(_settings)
@@ -102,7 +102,7 @@ Public Class frmKonfigurator
     ''' This test builds its connection from the text boxes, not from the saved settings, and logs
     ''' in with SQL user and password.
     ''' </summary>
-    Private Sub ClsFenlaVioButton2_Click(sender As Object, e As EventArgs) Handles btnVerbindungstext.Click
+    Private Sub btnVerbindungstext_Click(sender As Object, e As EventArgs) Handles btnVerbindungstext.Click
         Using myConnection As New SqlConnection
             Dim myBuilder As New SqlConnectionStringBuilder()
             myBuilder.DataSource = Me.tb_SqlServer.Text
