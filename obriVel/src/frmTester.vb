@@ -89,12 +89,12 @@ Public Class frmTester
                 Dim NachrichtenText As String = tb_SMSText.Text
                 Dim NachrichtenIDRück As String = ""
                 Dim AnzahlSMS As Integer = 0
-                Dim SMSStatusRück As Integer = 0
+                Dim SMSLimitRück As Integer = 0
                 Dim fehlerbericht As String = ""
 
                 ' Only the number sent is normalized; the text box keeps the raw input. On failure
                 ' the service's fehlerbericht is written to the event log.
-                If webServiceKWPSMS.SendTextSMS(WebPortalKundenNr, WebPortalPW, normalizeHandyNr(tb_SMSEmpfänger.Text), "Test", NachrichtenText, NachrichtenIDRück, AnzahlSMS, SMSStatusRück, fehlerbericht, "", "TEST") Then
+                If webServiceKWPSMS.SendTextSMS(WebPortalKundenNr, WebPortalPW, normalizeHandyNr(tb_SMSEmpfänger.Text), "Test", NachrichtenText, NachrichtenIDRück, AnzahlSMS, SMSLimitRück, fehlerbericht, "", "TEST") Then
 
                     MessageBox.Show("Die SMS wurde erfolgreich verschickt.", "SMS verschickt", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
 
@@ -173,8 +173,6 @@ Public Class frmTester
     ''' ends the whole read; it is logged, and the entries collected so far are returned.
     ''' </summary>
     Private Function getAktivitaetenMeldungen() As ArrayList
-
-        Dim blnZertifizierteVerbindung As Boolean = True
 
         Dim mySQLConnection As SqlConnection
         Dim mySQLCommand As SqlCommand
@@ -289,12 +287,12 @@ Public Class frmTester
                                 Select Case newAktivitaetenMeldung.ErinnerungsArt
 
                                     Case 1
-                                        'eMail
+                                        'Handy
                                         newAktivitaetenMeldung.ErinnerungsZiel = normalizeHandyNr(newAktivitaetenMeldung.ErinnerungsZiel)
 
                                     Case 2
-                                        'Handy 
-                                        'Behält immer seine Nummer als Ziel-Adresse
+                                        'eMail
+                                        'Behält immer seine Adresse als Ziel-Adresse
 
                                 End Select
 
