@@ -16,10 +16,9 @@ Public Class clsSrvBasis
     ''' Always returns True. It only stores the string and never tests the connection.
     ''' </summary>
     Public Shared Function init(ByVal sSQLConnectionString As String) As Boolean
-        Dim myVal = True
         SQLConnectionString = sSQLConnectionString
 
-        Return myVal
+        Return True
     End Function
 
     ''' <summary>
@@ -62,7 +61,6 @@ Public Class clsSrvBasis
             SQLConn.Open()
             Using SQLConn
                 Dim DataReader As SqlClient.SqlDataReader = SQLComm.ExecuteReader()
-                Dim RowsAffected As Int32 = 0
                 If DataReader.HasRows Then
                     ' The reader must be closed before another command runs on the same
                     ' connection. Otherwise ExecuteNonQuery throws unless MARS is enabled.
@@ -70,13 +68,13 @@ Public Class clsSrvBasis
                     SQLComm = New SqlClient.SqlCommand("UPDATE GrdFelde SET GrdInhalt = @Value WHERE GrdNummer = @Key", SQLConn)
                     SQLComm.Parameters.AddWithValue("@Value", If(Value, ""))
                     SQLComm.Parameters.AddWithValue("@Key", If(sKey, ""))
-                    RowsAffected = SQLComm.ExecuteNonQuery()
+                    SQLComm.ExecuteNonQuery()
                 Else
                     DataReader.Close()
                     SQLComm = New SqlClient.SqlCommand("INSERT INTO GrdFelde (GrdNummer, GrdInhalt) VALUES (@Key, @Value)", SQLConn)
                     SQLComm.Parameters.AddWithValue("@Key", If(sKey, ""))
                     SQLComm.Parameters.AddWithValue("@Value", If(Value, ""))
-                    RowsAffected = SQLComm.ExecuteNonQuery()
+                    SQLComm.ExecuteNonQuery()
                 End If
             End Using
         Catch ex As Exception

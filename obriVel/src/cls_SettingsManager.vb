@@ -34,7 +34,6 @@ Public Class cls_SettingsManager
     ''' before use.
     ''' </summary>
     Public Shared Function LoadSettings() As cls_Settings
-        Dim bolReturn As Boolean = True
         Dim strPFADConfig As String
         Dim mySettingsReader As XmlSerializer
         Dim myReader As Stream = Nothing
