@@ -487,12 +487,12 @@ Public Class clsSrvTerminErinnerungen
                             ' template as the text. The row is marked only when the send reports
                             ' success.
                             If sendeTerminErinnerung(sEmpfaengerNr, 1, myTermin) = True Then
-                                Dim myCommand10 As New SqlCommand
-                                myCommand10.Connection = myConn3
-                                myCommand10.CommandText = "update MontStrgTermine SET KundenTerminErinnerungErfolgreichVersendet = @KundenTerminErinnerungErfolgreichVersendet where TerminID = @TerminID"
-                                myCommand10.Parameters.AddWithValue("@KundenTerminErinnerungErfolgreichVersendet", "Ja")
-                                myCommand10.Parameters.AddWithValue("@TerminID", myTermin.TerminID)
-                                myCommand10.ExecuteNonQuery()
+                                Dim myCommand3 As New SqlCommand
+                                myCommand3.Connection = myConn3
+                                myCommand3.CommandText = "update MontStrgTermine SET KundenTerminErinnerungErfolgreichVersendet = @KundenTerminErinnerungErfolgreichVersendet where TerminID = @TerminID"
+                                myCommand3.Parameters.AddWithValue("@KundenTerminErinnerungErfolgreichVersendet", "Ja")
+                                myCommand3.Parameters.AddWithValue("@TerminID", myTermin.TerminID)
+                                myCommand3.ExecuteNonQuery()
                             End If
                         Else
                             Call clsEventLogger.logEvent(New Exception("Keine Handynummer angegeben bei Terminerinnerung für Kunden"), "Keine Handynummer angegeben bei Terminerinnerung für Kunden", ProgName)
