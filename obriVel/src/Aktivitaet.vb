@@ -27,7 +27,7 @@ Public Class Aktivität
     Public Eigentuemer As String = ""
     Public ZurInfo As Boolean = False
     Public Art As String = ""
-    Public ArtId As String = CStr(-1)
+    Public ArtId As String = "-1"
     Public Status As Integer = -1
     Public Betreff As String = ""
     ''' <summary>

@@ -40,7 +40,7 @@ Public Class frmKonfigurator
             tb_SqlDbname.Text = _settings.SQLConnDB
             tb_SqlBenutzer.Text = _settings.SQLConnUser
             tb_SqlPw.Text = _settings.SQLConnPW
-            num_Intervall.Value = Decimal.Parse(_settings.TimerPeriod.ToString())
+            num_Intervall.Value = _settings.TimerPeriod
             tb_MailAbsender.Text = _settings.EmailAbsender
             tb_MailBenutzername.Text = _settings.EmailBenutzername
             tb_MailEmail.Text = _settings.EmailAdresse
